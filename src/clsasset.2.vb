@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class clsasset
     ''' command carries no transaction and the insert fails. Every failure, from the insert or from
     ''' reading the id, reaches the caller as an ApplicationException.
     ''' </summary>
-    Friend Overloads Shared Function Insert(ByVal scConnection As SqlClient.SqlConnection, _
+    Friend Shared Function Insert(ByVal scConnection As SqlClient.SqlConnection, _
                                             ByVal strasset_tag As String, _
                                             ByVal strserial_number As String, _
                                             ByVal intitem_id As Integer, _

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class clsasset
 	''' written as DBNull when empty. The plain Integer, Short and Date arguments, asset_tag,
 	''' transact_as_whole and linking_is_child_checked_out are always written exactly as given.
 	''' </summary>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, _
+	Friend Shared Sub Update(ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction, ByVal intasset_id As Integer, _
 	 ByVal strasset_tag As String, ByVal strserial_number As String, _
 	 ByVal intitem_id As Integer, ByVal intdepartment_id As Integer, _
@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class clsasset
 	''' ParameterName and Value are used; type, size and direction settings play no part. The
 	''' connection and transaction rules are the same as for the full overload.
 	''' </summary>
-	Friend Overloads Shared Sub Update(ByVal scConnection As SqlConnection, _
+	Friend Shared Sub Update(ByVal scConnection As SqlConnection, _
 	 ByVal stTransaction As SqlTransaction, ByVal intasset_id As Integer, _
 	 ByVal ParamArray aspParams() As SqlParameter)
 
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class clsasset
 	''' Returns the first row the server sends back from the whole table, or Nothing when the table
 	''' is empty. There is no ORDER BY, so which row comes first is not fixed.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow() As DataRow
+	Friend Shared Function GetDataRow() As DataRow
 
 		GetDataRow = Nothing
 
@@ -454,7 +454,7 @@ Partial Friend NotInheritable Class clsasset
 	''' Same as GetDataRow(), but restricted to rows where every named column equals its parameter's
 	''' value. Returns Nothing when no row matches.
 	''' </summary>
-	Friend Overloads Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As DataRow
+	Friend Shared Function GetDataRow(ByVal ParamArray aspParams() As SqlParameter) As DataRow
 
 		GetDataRow = Nothing
 
@@ -535,7 +535,7 @@ Partial Friend NotInheritable Class clsasset
 	''' Returns every asset row, or an empty table rather than Nothing when there are none. The
 	''' returned DataTable is not disposed here; the caller owns it.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable() As DataTable
+	Friend Shared Function GetDataTable() As DataTable
 
 		Try
 
@@ -578,7 +578,7 @@ Partial Friend NotInheritable Class clsasset
 	''' with AND, and no WHERE clause when no parameters are given. The same rule about reusing
 	''' parameter objects applies. Returns an empty table when nothing matches.
 	''' </summary>
-	Friend Overloads Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As DataTable
+	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As DataTable
 
 		Try
 

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class clsitem
     ' Insert Method:  This method persists a new instance of this entity to the database.
     ' Inserts the supplied values into a new record in the item table.
     ' Returns: Nothing
-    Friend Overloads Shared Sub Insert(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
+    Friend Shared Sub Insert(ByVal scConnection As System.Data.SqlClient.SqlConnection, _
                                        ByVal stTransaction As System.Data.SqlClient.SqlTransaction, _
                                        ByVal intitem_id As Integer, _
                                        ByVal stritem_number As String, _

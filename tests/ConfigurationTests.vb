@@ -1,0 +1,36 @@
+Imports System.Configuration
+
+Public Class ConfigurationTests
+    Inherits ProgramTest
+
+    Private Const AssetString As String = "Data Source=127.0.0.1,14330;Initial Catalog=asset;Persist Security Info=True;User ID=sa;Password=one"
+    Private Const InventoryString As String = "Data Source=127.0.0.1,14330;Initial Catalog=inventory;Persist Security Info=True;User ID=inv;Password=two"
+
+    <Fact>
+    Public Sub LoadsEightFieldsAndSavesBothStrings()
+        gConnectionStringPelmeviaAsset = AssetString
+        gConnectionStringPelmeviaInventory = InventoryString
+        Dim file = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
+        Dim original = IO.File.ReadAllText(file.FilePath)
+        Try
+            Using frm = New frmConfiguration().Opened()
+                Assert.Equal({"127.0.0.1,14330", "asset", "sa", "one", "127.0.0.1,14330", "inventory", "inv", "two"},
+                             {frm.txtHostAsset.Text, frm.txtDatabaseAsset.Text, frm.txtLoginAsset.Text, frm.txtPassAsset.Text,
+                              frm.txtHostInventory.Text, frm.txtDatabaseInventory.Text, frm.txtLoginInventory.Text, frm.txtPassInventory.Text})
+                frm.txtDatabaseInventory.Text = "inventory2"
+                Assert.Equal({"Saved successfully!"}, Ui.Run(Sub() frm.btnSave.PerformClick()))
+            End Using
+            Dim expected = InventoryString.Replace("inventory;", "inventory2;")
+            Assert.Equal(expected, gConnectionStringPelmeviaInventory)
+            Assert.Equal(AssetString, gConnectionString)
+            file = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
+            Assert.Equal(AssetString, file.AppSettings.Settings("PelmeviaAssetConnectionString").Value)
+            Assert.Equal(expected, file.AppSettings.Settings("PelmeviaInventoryConnectionString").Value)
+        Finally
+            IO.File.WriteAllText(file.FilePath, original)
+            ConfigurationManager.RefreshSection("appSettings")
+            LoadConfiguration()
+        End Try
+    End Sub
+
+End Class
