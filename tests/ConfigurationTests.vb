@@ -33,4 +33,16 @@ Public Class ConfigurationTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TestConnectionReportsSuccessOrTheError()
+        Using frm = New frmConfiguration().Opened()
+            Assert.Equal({"Connected successfully!"}, Ui.Run(Sub() frm.btnTestConnAsset.PerformClick()))
+            Assert.Equal({"Connected successfully!"}, Ui.Run(Sub() frm.btnTestConnInventory.PerformClick()))
+            frm.txtHostAsset.Text = "127.0.0.1,1"
+            Dim message = Assert.Single(Ui.Run(Sub() frm.btnTestConnAsset.PerformClick()))
+            Assert.NotEqual("Connected successfully!", message)
+            Assert.NotEmpty(message)
+        End Using
+    End Sub
+
 End Class

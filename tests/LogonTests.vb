@@ -14,6 +14,29 @@ Public Class LogonTests
     End Sub
 
     <Fact>
+    Public Sub KnownUserClosesLogonWithUserId()
+        Db.Clear()
+        Dim id = CLng(Db.Exec("asset", "INSERT INTO users (user_logon, user_name, record_status) VALUES ('tester', 'Test User', 1); SELECT @@IDENTITY"))
+        gUserLogonID = 0
+        Using frm = New frmLogon().Opened()
+            frm.txtUsername.Text = "tester"
+            Assert.Empty(Ui.Run(Sub() frm.OK.PerformClick()))
+            Assert.False(frm.Visible)
+        End Using
+        Assert.Equal(id, gUserLogonID)
+    End Sub
+
+    <Fact>
+    Public Sub UnknownUserIsRefused()
+        Db.Clear()
+        Using frm = New frmLogon().Opened()
+            frm.txtUsername.Text = "nobody"
+            Assert.Equal({"Invalid details. Can not find user."}, Ui.Run(Sub() frm.OK.PerformClick()))
+            Assert.True(frm.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AccessCodeOpensConfiguration()
         Dim opened As New List(Of Form)
         Using frm = New frmLogon().Opened()
