@@ -146,6 +146,8 @@ Friend Class Session
                 End Select
             Loop
         Catch ex As IOException
+        Catch ex As Exception
+            Console.Error.WriteLine(ex)
         Finally
             If m_db IsNot Nothing Then m_db.Dispose()
             m_client.Close()
@@ -351,9 +353,13 @@ Friend Class Session
         For Each strPiece As String In Regex.Split(strText, ";(?=(?:[^']*'[^']*')*[^']*$)")
             For Each strStatement As String In Regex.Split(strPiece, "(?=\bSET\s+(?:FMTONLY|NO_BROWSETABLE)\s+O)|(?=\bexec\s)", RegexOptions.IgnoreCase)
                 If strStatement.Trim().Length = 0 Then Continue For
+                Dim lngStart As Long = m_out.Length, lngLastDone As Long = m_lastDone
                 Try
                     ExecuteOne(strStatement.Trim(), dicParams)
                 Catch ex As Exception
+                    ' A result half written is dropped; the error takes its place.
+                    m_out.SetLength(lngStart)
+                    m_lastDone = lngLastDone
                     WriteError(ex.Message)
                     WriteDone(m_doneToken, &H2 Or If(m_doneToken = &HFF, 1, 0), 0, 0)
                     Return False
