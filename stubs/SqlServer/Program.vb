@@ -380,6 +380,7 @@ Friend Class Session
                 Case "FMTONLY" : m_fmtOnly = blnOn
                 Case "NO_BROWSETABLE" : m_browse = blnOn
             End Select
+            If strStatement.Length > mSet.Length Then ExecuteOne(strStatement.Substring(mSet.Length).Trim(), dicParams)
         ElseIf mCollations.Success Then
             Dim strTable As String = TableName(mCollations.Groups(1).Value)
             Dim lstColumns As New List(Of Column) From {
