@@ -1081,22 +1081,22 @@ Public Class frmMain
 
 
             Dim entity As New AssetEntity()
-            entity.AssetId = dt(0).Item("asset_id")
+            entity.AssetId = dt.Rows(0).Item("asset_id")
             entity.AssetTag = strAssetTag
-            entity.CompanyId = dt(0).Item("company_id")
-            entity.LocationId = dt(0).Item("location_id")
-            entity.DepartmentId = dt(0).Item("department_id")
-            entity.ConditionId = dt(0).Item("condition_id")
+            entity.CompanyId = dt.Rows(0).Item("company_id")
+            entity.LocationId = dt.Rows(0).Item("location_id")
+            entity.DepartmentId = dt.Rows(0).Item("department_id")
+            entity.ConditionId = dt.Rows(0).Item("condition_id")
             ' A DBNull serial number becomes an empty string; the other columns are assigned as
             ' they come.
-            If dt(0).Item("serial_number") Is DBNull.Value Then
+            If dt.Rows(0).Item("serial_number") Is DBNull.Value Then
                 entity.SerialNumber = ""
             Else
-                entity.SerialNumber = CType(dt(0).Item("serial_number"), String)
+                entity.SerialNumber = CType(dt.Rows(0).Item("serial_number"), String)
             End If
 
-            entity.RecordStatus = dt(0).Item("record_status")
-            entity.ItemId = dt(0).Item("item_id")
+            entity.RecordStatus = dt.Rows(0).Item("record_status")
+            entity.ItemId = dt.Rows(0).Item("item_id")
             Return entity
         End If
 
@@ -1117,9 +1117,9 @@ Public Class frmMain
 
             Dim invetorInventoryEntity As New InventoryInventoryEntity
             invetorInventoryEntity.ItemId = m_inventoryItemEntity.ItemId
-            invetorInventoryEntity.InventoryId = dt(0).Item("inventory_id")
-            invetorInventoryEntity.Quantity = dt(0).Item("quantity")
-            invetorInventoryEntity.LocationId = dt(0).Item("location_id")
+            invetorInventoryEntity.InventoryId = dt.Rows(0).Item("inventory_id")
+            invetorInventoryEntity.Quantity = dt.Rows(0).Item("quantity")
+            invetorInventoryEntity.LocationId = dt.Rows(0).Item("location_id")
             Return invetorInventoryEntity
         End If
         Return Nothing
@@ -1136,17 +1136,17 @@ Public Class frmMain
 
             m_inventoryItemEntity = New InventoryItemEntity
 
-            m_inventoryItemEntity.ItemId = CType(dtItem(0).Item("item_id"), Integer)
-            m_inventoryItemEntity.QtyAvailable = dtItem(0).Item("qty_available")
-            m_inventoryItemEntity.QtyInHouse = dtItem(0).Item("qty_in_house")
-            m_inventoryItemEntity.ItemNumber = dtItem(0).Item("item_number")
+            m_inventoryItemEntity.ItemId = CType(dtItem.Rows(0).Item("item_id"), Integer)
+            m_inventoryItemEntity.QtyAvailable = dtItem.Rows(0).Item("qty_available")
+            m_inventoryItemEntity.QtyInHouse = dtItem.Rows(0).Item("qty_in_house")
+            m_inventoryItemEntity.ItemNumber = dtItem.Rows(0).Item("item_number")
             ' Appending "" turns a DBNull description into an empty string.
-            m_inventoryItemEntity.Description = dtItem(0).Item("description") & ""
-            m_inventoryItemEntity.CompanyId = dtItem(0).Item("company_id")
-            m_inventoryItemEntity.RecordStatus = dtItem(0).Item("record_status")
-            m_inventoryItemEntity.SupplierId = dtItem(0).Item("supplier_id")
-            m_inventoryItemEntity.QtyCheckedOut = dtItem(0).Item("qty_checked_out")
-            m_inventoryItemEntity.CheckoutDuration = dtItem(0).Item("checkout_duration")
+            m_inventoryItemEntity.Description = dtItem.Rows(0).Item("description") & ""
+            m_inventoryItemEntity.CompanyId = dtItem.Rows(0).Item("company_id")
+            m_inventoryItemEntity.RecordStatus = dtItem.Rows(0).Item("record_status")
+            m_inventoryItemEntity.SupplierId = dtItem.Rows(0).Item("supplier_id")
+            m_inventoryItemEntity.QtyCheckedOut = dtItem.Rows(0).Item("qty_checked_out")
+            m_inventoryItemEntity.CheckoutDuration = dtItem.Rows(0).Item("checkout_duration")
 
         End If
         Return m_inventoryItemEntity
@@ -1159,11 +1159,11 @@ Public Class frmMain
 
         If dtEmployee.Rows.Count > 0 Then
             m_employeeEntity = New EmployeeEntity
-            m_employeeEntity.EmployeeId = dtEmployee(0).Item("employee_id")
-            m_employeeEntity.EmployeeNumber = dtEmployee(0).Item("employee_number")
-            m_employeeEntity.FirstName = dtEmployee(0).Item("first_name")
-            m_employeeEntity.LastName = dtEmployee(0).Item("last_name")
-            m_employeeEntity.DepartmentId = dtEmployee(0).Item("department_id")
+            m_employeeEntity.EmployeeId = dtEmployee.Rows(0).Item("employee_id")
+            m_employeeEntity.EmployeeNumber = dtEmployee.Rows(0).Item("employee_number")
+            m_employeeEntity.FirstName = dtEmployee.Rows(0).Item("first_name")
+            m_employeeEntity.LastName = dtEmployee.Rows(0).Item("last_name")
+            m_employeeEntity.DepartmentId = dtEmployee.Rows(0).Item("department_id")
             m_blnEmployee = True
         End If
 
@@ -1173,9 +1173,9 @@ Public Class frmMain
         If dtCustomer.Rows.Count > 0 Then
 
             m_customerEntity = New CustomerEntity
-            m_customerEntity.CustomerId = dtCustomer(0).Item("customer_id")
-            m_customerEntity.CustomerNumber = dtCustomer(0).Item("customer_number")
-            m_customerEntity.Name = dtCustomer(0).Item("name")
+            m_customerEntity.CustomerId = dtCustomer.Rows(0).Item("customer_id")
+            m_customerEntity.CustomerNumber = dtCustomer.Rows(0).Item("customer_number")
+            m_customerEntity.Name = dtCustomer.Rows(0).Item("name")
             m_blnEmployee = False
         End If
 
@@ -1185,9 +1185,9 @@ Public Class frmMain
         If dtCustomer.Rows.Count > 0 Then
 
             m_inventoryCustomerEntity = New InventoryCustomerEntity
-            m_inventoryCustomerEntity.CustomerId = dtCustomer(0).Item("customer_id")
-            m_inventoryCustomerEntity.CustomerNumber = dtCustomer(0).Item("customer_number")
-            m_inventoryCustomerEntity.Name = dtCustomer(0).Item("name")
+            m_inventoryCustomerEntity.CustomerId = dtCustomer.Rows(0).Item("customer_id")
+            m_inventoryCustomerEntity.CustomerNumber = dtCustomer.Rows(0).Item("customer_number")
+            m_inventoryCustomerEntity.Name = dtCustomer.Rows(0).Item("name")
             m_blnEmployee = False
         End If
 

@@ -50,6 +50,7 @@ Module mdlVariables
         Application.EnableVisualStyles()
         Dim logon As New frmLogon
         logon.ShowDialog()
+        If gUserLogonID > 0 Then Application.Run(New frmMain)
     End Sub
 
     ''' <summary>
