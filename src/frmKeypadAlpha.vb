@@ -15,7 +15,7 @@ Public Class frmKeypadAlpha
         Me.Text = "Keypad"
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.StartPosition = FormStartPosition.CenterScreen
-        Me.ClientSize = New Size(660, 420)
+        Me.ClientSize = New Size(690, 420)
         txtValue.Font = New Font("Microsoft Sans Serif", 20)
         txtValue.SetBounds(10, 10, 640, 40)
         Me.Controls.Add(txtValue)
