@@ -8,56 +8,7 @@ Friend NotInheritable Class clsasset_transactions
 	''' </summary>
 	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As DataTable
 
-		Try
-
-			Dim lstrFilters As New List(Of String)
-			Dim strSQL As String
-
-			strSQL = "SELECT [transaction_id], [trans_type], [asset_id], [location_id], [other_location_id], [user_id], [department_id], [reason_id], [action_type], [entry_date], [trans_date], [date_acquired], [maint_date], [maint_complete], [condition_id], [cost], [customer_id], [employee_id], [supplier_id], [serial_number], [record_status], [record_source], [company_id] FROM [asset_transactions]"
-
-			Dim parameter As SqlParameter
-
-			For Each parameter In aspParams
-
-				lstrFilters.Add("[" & parameter.ParameterName.Trim("@"c) & "] = " & parameter.ParameterName)
-
-			Next
-
-			If lstrFilters.Count > 0 Then
-
-				strSQL &= " WHERE " & String.Join(" AND ", lstrFilters.ToArray)
-
-			End If
-
-			Using scConnection As New SqlConnection(gConnectionString)
-
-				scConnection.Open()
-
-				Using cmdSelect As New SqlCommand(strSQL, scConnection)
-
-					cmdSelect.Parameters.AddRange(aspParams)
-
-					Using daAdapter As New SqlDataAdapter(cmdSelect)
-
-						Dim dtData As New DataTable("asset_transactions")
-
-						daAdapter.Fill(dtData)
-
-						GetDataTable = dtData
-
-					End Using
-
-				End Using
-
-				scConnection.Close()
-
-			End Using
-
-		Catch ex As Exception
-
-			Throw New ApplicationException("clsasset_transactions.GetDataTable: Error retrieving data from table ""asset_transactions"": " & ex.Message, ex)
-
-		End Try
+		Return FillTable("clsasset_transactions.GetDataTable", "asset_transactions", FilterSQL("SELECT [transaction_id], [trans_type], [asset_id], [location_id], [other_location_id], [user_id], [department_id], [reason_id], [action_type], [entry_date], [trans_date], [date_acquired], [maint_date], [maint_complete], [condition_id], [cost], [customer_id], [employee_id], [supplier_id], [serial_number], [record_status], [record_source], [company_id] FROM [asset_transactions]", aspParams), aspParams)
 
 	End Function
 
@@ -67,63 +18,7 @@ Friend NotInheritable Class clsasset_transactions
 	''' </summary>
 	Friend Shared Sub Update(ByVal inttransaction_id As Integer, ByVal ParamArray aspParams() As SqlParameter)
 
-		Dim dtb As DataTable
-		Dim spParam As SqlParameter
-
-		Try
-
-			Dim strSQL As String = "SELECT [transaction_id], [trans_type], [asset_id], [location_id], [other_location_id], [user_id], [department_id], [reason_id], [action_type], [entry_date], [trans_date], [date_acquired], [maint_date], [maint_complete], [condition_id], [cost], [customer_id], [employee_id], [supplier_id], [serial_number], [record_status], [record_source], [company_id] FROM [asset_transactions] WHERE [transaction_id] = @transaction_id"
-
-			Using cnn As New SqlConnection(gConnectionString)
-
-				cnn.Open()
-
-				Using cmd As New SqlCommand(strSQL, cnn)
-
-					cmd.Parameters.AddWithValue("@transaction_id", inttransaction_id)
-
-					Using dad As New SqlDataAdapter(cmd)
-
-						Using cmb As New SqlCommandBuilder(dad)
-
-							dtb = New DataTable("asset_transactions")
-							dad.Fill(dtb)
-
-							If dtb.Rows.Count > 0 Then
-
-								For Each spParam In aspParams
-
-									If spParam.Value Is Nothing Then
-										dtb.Rows(0).Item(spParam.ParameterName.Trim(CType("@", Char))) = DBNull.Value
-									Else
-										dtb.Rows(0).Item(spParam.ParameterName.Trim(CType("@", Char))) = spParam.Value
-									End If
-
-								Next
-
-								dad.Update(dtb)
-
-							Else
-
-								Throw New ApplicationException("Record not found in table ""asset_transactions"".")
-
-							End If
-
-						End Using
-
-					End Using
-
-				End Using
-
-				cnn.Close()
-
-			End Using
-
-		Catch ex As Exception
-
-			Throw New ApplicationException("clsasset_transactions.Update: Error updating record in table ""asset_transactions"": " & ex.Message, ex)
-
-		End Try
+		UpdateColumns("clsasset_transactions.Update", "asset_transactions", "SELECT [transaction_id], [trans_type], [asset_id], [location_id], [other_location_id], [user_id], [department_id], [reason_id], [action_type], [entry_date], [trans_date], [date_acquired], [maint_date], [maint_complete], [condition_id], [cost], [customer_id], [employee_id], [supplier_id], [serial_number], [record_status], [record_source], [company_id] FROM [asset_transactions]", "transaction_id", inttransaction_id, aspParams)
 
 	End Sub
 
@@ -238,7 +133,7 @@ Friend NotInheritable Class clsasset_transactions
 	''' </summary>
 	Friend Shared Function GetItemsOutListForCustomer(ByVal intperson_id As Integer, ByVal inttrans_type As Integer) As DataTable
 
-		Return GetList("GetItemsOutListForCustomer", "SELECT DISTINCT [asset_id] FROM [asset_transactions] WHERE [trans_type] = @trans_type AND [record_status] = 1 AND ([customer_id] = @person_id OR [employee_id] = @person_id)",
+		Return FillTable("clsasset_transactions.GetItemsOutListForCustomer", "asset_transactions", "SELECT DISTINCT [asset_id] FROM [asset_transactions] WHERE [trans_type] = @trans_type AND [record_status] = 1 AND ([customer_id] = @person_id OR [employee_id] = @person_id)",
 		               New SqlParameter("@person_id", intperson_id), New SqlParameter("@trans_type", inttrans_type))
 
 	End Function
@@ -248,7 +143,7 @@ Friend NotInheritable Class clsasset_transactions
 	''' </summary>
 	Friend Shared Function GetItemsOutList(ByVal intemployee_id As Integer, ByVal inttrans_type As Integer) As DataTable
 
-		Return GetList("GetItemsOutList", "SELECT [transaction_id], [asset_id], [trans_date], [date_acquired] FROM [asset_transactions] WHERE [employee_id] = @employee_id AND [trans_type] = @trans_type AND [record_status] = 1",
+		Return FillTable("clsasset_transactions.GetItemsOutList", "asset_transactions", "SELECT [transaction_id], [asset_id], [trans_date], [date_acquired] FROM [asset_transactions] WHERE [employee_id] = @employee_id AND [trans_type] = @trans_type AND [record_status] = 1",
 		               New SqlParameter("@employee_id", intemployee_id), New SqlParameter("@trans_type", inttrans_type))
 
 	End Function
@@ -259,45 +154,11 @@ Friend NotInheritable Class clsasset_transactions
 	''' </summary>
 	Friend Shared Function GetRecordDetail(ByVal intperson_id As Integer, ByVal blnEmployee As Boolean, ByVal inttrans_type As Integer, ByVal intasset_id As Integer) As DataTable
 
-		Return GetList("GetRecordDetail", "SELECT [asset_transactions].[transaction_id], [asset_transactions].[entry_date], [asset_transactions].[date_acquired], [asset_transactions].[trans_date], [asset].[asset_tag], [item].[description] " &
+		Return FillTable("clsasset_transactions.GetRecordDetail", "asset_transactions", "SELECT [asset_transactions].[transaction_id], [asset_transactions].[entry_date], [asset_transactions].[date_acquired], [asset_transactions].[trans_date], [asset].[asset_tag], [item].[description] " &
 		               "FROM [asset_transactions] INNER JOIN [asset] ON [asset].[asset_id] = [asset_transactions].[asset_id] LEFT JOIN [item] ON [item].[item_id] = [asset].[item_id] " &
 		               "WHERE [asset_transactions].[" & If(blnEmployee, "employee_id", "customer_id") & "] = @person_id AND [asset_transactions].[trans_type] = @trans_type AND [asset_transactions].[asset_id] = @asset_id " &
 		               "ORDER BY [asset_transactions].[trans_date]",
 		               New SqlParameter("@person_id", intperson_id), New SqlParameter("@trans_type", inttrans_type), New SqlParameter("@asset_id", intasset_id))
-
-	End Function
-
-	Private Shared Function GetList(ByVal strMethod As String, ByVal strSQL As String, ByVal ParamArray aspParams() As SqlParameter) As DataTable
-
-		Try
-
-			Using scConnection As New SqlConnection(gConnectionString)
-
-				scConnection.Open()
-
-				Using cmdSelect As New SqlCommand(strSQL, scConnection)
-
-					cmdSelect.Parameters.AddRange(aspParams)
-
-					Using daAdapter As New SqlDataAdapter(cmdSelect)
-
-						Dim dtData As New DataTable("asset_transactions")
-
-						daAdapter.Fill(dtData)
-
-						Return dtData
-
-					End Using
-
-				End Using
-
-			End Using
-
-		Catch ex As Exception
-
-			Throw New ApplicationException("clsasset_transactions." & strMethod & ": Error retrieving data from table ""asset_transactions"": " & ex.Message, ex)
-
-		End Try
 
 	End Function
 

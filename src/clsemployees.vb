@@ -8,56 +8,7 @@ Friend NotInheritable Class clsemployees
 	''' </summary>
 	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As DataTable
 
-		Try
-
-			Dim lstrFilters As New List(Of String)
-			Dim strSQL As String
-
-			strSQL = "SELECT [employee_id], [employee_number], [last_name], [first_name], [title], [department_id], [manager_id], [email], [date_added], [usrdefdate1], [usrdefdate2], [usrdefdate3], [usrdefdate4], [usrdefdate5], [usrdefnumber1], [usrdefnumber2], [usrdefnumber3], [usrdefnumber4], [usrdefnumber5], [usrdeftext1], [usrdeftext2], [usrdeftext3], [usrdeftext4], [usrdeftext5], [usrdeftext6], [usrdeftext7], [usrdeftext8], [usrdeftext9], [usrdeftext10], [company_id], [record_status], [date_updated] FROM [employees]"
-
-			Dim parameter As SqlParameter
-
-			For Each parameter In aspParams
-
-				lstrFilters.Add("[" & parameter.ParameterName.Trim("@"c) & "] = " & parameter.ParameterName)
-
-			Next
-
-			If lstrFilters.Count > 0 Then
-
-				strSQL &= " WHERE " & String.Join(" AND ", lstrFilters.ToArray)
-
-			End If
-
-			Using scConnection As New SqlConnection(gConnectionString)
-
-				scConnection.Open()
-
-				Using cmdSelect As New SqlCommand(strSQL, scConnection)
-
-					cmdSelect.Parameters.AddRange(aspParams)
-
-					Using daAdapter As New SqlDataAdapter(cmdSelect)
-
-						Dim dtData As New DataTable("employees")
-
-						daAdapter.Fill(dtData)
-
-						GetDataTable = dtData
-
-					End Using
-
-				End Using
-
-				scConnection.Close()
-
-			End Using
-
-		Catch ex As Exception
-
-			Throw New ApplicationException("clsemployees.GetDataTable: Error retrieving data from table ""employees"": " & ex.Message, ex)
-
-		End Try
+		Return FillTable("clsemployees.GetDataTable", "employees", FilterSQL("SELECT [employee_id], [employee_number], [last_name], [first_name], [title], [department_id], [manager_id], [email], [date_added], [usrdefdate1], [usrdefdate2], [usrdefdate3], [usrdefdate4], [usrdefdate5], [usrdefnumber1], [usrdefnumber2], [usrdefnumber3], [usrdefnumber4], [usrdefnumber5], [usrdeftext1], [usrdeftext2], [usrdeftext3], [usrdeftext4], [usrdeftext5], [usrdeftext6], [usrdeftext7], [usrdeftext8], [usrdeftext9], [usrdeftext10], [company_id], [record_status], [date_updated] FROM [employees]", aspParams), aspParams)
 
 	End Function
 
@@ -66,29 +17,9 @@ Friend NotInheritable Class clsemployees
 	''' </summary>
 	Friend Shared Function GetID(ByVal stremployee_number As String) As Integer
 
-		Try
+		Dim dtData As DataTable = FillTable("clsemployees.GetID", "employees", "SELECT [employee_id] FROM [employees] WHERE [employee_number] = @employee_number", New SqlParameter("@employee_number", stremployee_number))
 
-			Using scConnection As New SqlConnection(gConnectionString)
-
-				scConnection.Open()
-
-				Using cmdSelect As New SqlCommand("SELECT [employee_id] FROM [employees] WHERE [employee_number] = @employee_number", scConnection)
-
-					cmdSelect.Parameters.AddWithValue("@employee_number", stremployee_number)
-
-					Dim objID As Object = cmdSelect.ExecuteScalar()
-
-					Return If(objID Is Nothing OrElse objID Is DBNull.Value, 0, CInt(objID))
-
-				End Using
-
-			End Using
-
-		Catch ex As Exception
-
-			Throw New ApplicationException("clsemployees.GetID: Error retrieving data from table ""employees"": " & ex.Message, ex)
-
-		End Try
+		Return If(dtData.Rows.Count > 0 AndAlso dtData.Rows(0)(0) IsNot DBNull.Value, CInt(dtData.Rows(0)(0)), 0)
 
 	End Function
 

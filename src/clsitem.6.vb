@@ -8,56 +8,7 @@ Partial Friend NotInheritable Class clsitem
 	''' </summary>
 	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As DataTable
 
-		Try
-
-			Dim lstrFilters As New List(Of String)
-			Dim strSQL As String
-
-			strSQL = "SELECT [item_id], [item_number], [description], [class_id], [default_location_id], [cost], [avgcost], [manufacturer_id], [category_id], [model], [unit_of_measure], [reorder_qty], [alt_item_number], [linked_file], [list_price], [sale_price], [supplier_id], [manager], [checkout_duration], [width], [height], [length], [dimension_unit], [weight], [weight_unit], [usrdefdate1], [usrdefdate2], [usrdefdate3], [usrdefdate4], [usrdefdate5], [usrdefnumber1], [usrdefnumber2], [usrdefnumber3], [usrdefnumber4], [usrdefnumber5], [usrdeftext1], [usrdeftext2], [usrdeftext3], [usrdeftext4], [usrdeftext5], [usrdeftext6], [usrdeftext7], [usrdeftext8], [usrdeftext9], [usrdeftext10], [record_status], [company_id], [date_updated] FROM [item]"
-
-			Dim parameter As SqlParameter
-
-			For Each parameter In aspParams
-
-				lstrFilters.Add("[" & parameter.ParameterName.Trim("@"c) & "] = " & parameter.ParameterName)
-
-			Next
-
-			If lstrFilters.Count > 0 Then
-
-				strSQL &= " WHERE " & String.Join(" AND ", lstrFilters.ToArray)
-
-			End If
-
-			Using scConnection As New SqlConnection(gConnectionString)
-
-				scConnection.Open()
-
-				Using cmdSelect As New SqlCommand(strSQL, scConnection)
-
-					cmdSelect.Parameters.AddRange(aspParams)
-
-					Using daAdapter As New SqlDataAdapter(cmdSelect)
-
-						Dim dtData As New DataTable("item")
-
-						daAdapter.Fill(dtData)
-
-						GetDataTable = dtData
-
-					End Using
-
-				End Using
-
-				scConnection.Close()
-
-			End Using
-
-		Catch ex As Exception
-
-			Throw New ApplicationException("clsitem.GetDataTable: Error retrieving data from table ""item"": " & ex.Message, ex)
-
-		End Try
+		Return FillTable("clsitem.GetDataTable", "item", FilterSQL("SELECT [item_id], [item_number], [description], [class_id], [default_location_id], [cost], [avgcost], [manufacturer_id], [category_id], [model], [unit_of_measure], [reorder_qty], [alt_item_number], [linked_file], [list_price], [sale_price], [supplier_id], [manager], [checkout_duration], [width], [height], [length], [dimension_unit], [weight], [weight_unit], [usrdefdate1], [usrdefdate2], [usrdefdate3], [usrdefdate4], [usrdefdate5], [usrdefnumber1], [usrdefnumber2], [usrdefnumber3], [usrdefnumber4], [usrdefnumber5], [usrdeftext1], [usrdeftext2], [usrdeftext3], [usrdeftext4], [usrdeftext5], [usrdeftext6], [usrdeftext7], [usrdeftext8], [usrdeftext9], [usrdeftext10], [record_status], [company_id], [date_updated] FROM [item]", aspParams), aspParams)
 
 	End Function
 

@@ -8,56 +8,7 @@ Friend NotInheritable Class clsusers
 	''' </summary>
 	Friend Shared Function GetDataTable(ByVal ParamArray aspParams() As SqlParameter) As DataTable
 
-		Try
-
-			Dim lstrFilters As New List(Of String)
-			Dim strSQL As String
-
-			strSQL = "SELECT [user_id], [user_logon], [user_name], [record_status] FROM [users]"
-
-			Dim parameter As SqlParameter
-
-			For Each parameter In aspParams
-
-				lstrFilters.Add("[" & parameter.ParameterName.Trim("@"c) & "] = " & parameter.ParameterName)
-
-			Next
-
-			If lstrFilters.Count > 0 Then
-
-				strSQL &= " WHERE " & String.Join(" AND ", lstrFilters.ToArray)
-
-			End If
-
-			Using scConnection As New SqlConnection(gConnectionString)
-
-				scConnection.Open()
-
-				Using cmdSelect As New SqlCommand(strSQL, scConnection)
-
-					cmdSelect.Parameters.AddRange(aspParams)
-
-					Using daAdapter As New SqlDataAdapter(cmdSelect)
-
-						Dim dtData As New DataTable("users")
-
-						daAdapter.Fill(dtData)
-
-						GetDataTable = dtData
-
-					End Using
-
-				End Using
-
-				scConnection.Close()
-
-			End Using
-
-		Catch ex As Exception
-
-			Throw New ApplicationException("clsusers.GetDataTable: Error retrieving data from table ""users"": " & ex.Message, ex)
-
-		End Try
+		Return FillTable("clsusers.GetDataTable", "users", FilterSQL("SELECT [user_id], [user_logon], [user_name], [record_status] FROM [users]", aspParams), aspParams)
 
 	End Function
 
