@@ -19,7 +19,12 @@ Public Class LogonTests
         Dim id = CLng(Db.Exec("asset", "INSERT INTO users (user_logon, user_name, record_status) VALUES ('tester', 'Test User', 1); SELECT @@IDENTITY"))
         gUserLogonID = 0
         Using frm = New frmLogon().Opened()
-            frm.txtUsername.Text = "tester"
+            Ui.Run(Sub() Ui.Tap(frm.txtUsername), Sub(f)
+                                                       Dim keypad = CType(f, frmKeypadAlpha)
+                                                       keypad.Value = "tester"
+                                                       keypad.btnOK.PerformClick()
+                                                   End Sub)
+            Assert.Equal("tester", frm.txtUsername.Text)
             Assert.Empty(Ui.Run(Sub() frm.OK.PerformClick()))
             Assert.False(frm.Visible)
         End Using

@@ -44,7 +44,7 @@ Public Class MainTests
         Dim file = IO.Path.Combine(ConfigurationManager.AppSettings("ScannerFolder"), "USBScanner.txt")
         Return Ui.Run(Sub()
                           IO.File.AppendAllText(file, label & Environment.NewLine)
-                          Pump(500)
+                          Pump(700)
                       End Sub, answer)
     End Function
 
@@ -223,6 +223,19 @@ Public Class MainTests
         logon.txtUsername.Text = "tester"
         Assert.Empty(Ui.Run(Sub() logon.OK.PerformClick()))
         Assert.True(m_main.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheProductAndExitCloses()
+        Dim about = ""
+        Ui.Run(Sub() m_main.AboutToolStripMenuItem.PerformClick(), Sub(f)
+                                                                      about = CType(f, frmAboutBox).lblInfo.Text
+                                                                      f.Close()
+                                                                  End Sub)
+        Assert.Contains("TelnoRia", about)
+        Assert.Contains("Version 1.0.0", about)
+        m_main.ExitToolStripMenuItem.PerformClick()
+        Assert.True(m_main.IsDisposed)
     End Sub
 
 End Class

@@ -35,6 +35,13 @@ Friend Module Ui
     End Function
 
     ''' <summary>
+    ''' Raises a control's Click as a tap on it does.
+    ''' </summary>
+    Friend Sub Tap(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
     ''' Shows the form without blocking, as the program shows it, and lets it load.
     ''' </summary>
     <Extension()>
