@@ -34,6 +34,17 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub SameServerMirrorsHostLoginAndPassword()
+        Using frm = New frmConfiguration().Opened()
+            frm.txtHostAsset.Text = "dbhost"
+            frm.chkSameServer.Checked = True
+            frm.txtPassAsset.Text = "secret"
+            Assert.Equal({"dbhost", "sa", "secret", "inventory"}, {frm.txtHostInventory.Text, frm.txtLoginInventory.Text, frm.txtPassInventory.Text, frm.txtDatabaseInventory.Text})
+            Assert.False(frm.txtHostInventory.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TestConnectionReportsSuccessOrTheError()
         Using frm = New frmConfiguration().Opened()
             Assert.Equal({"Connected successfully!"}, Ui.Run(Sub() frm.btnTestConnAsset.PerformClick()))

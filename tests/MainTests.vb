@@ -110,6 +110,19 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub ScanningTheItemAgainWhileItsQuantityIsAskedAddsOne()
+        Dim shown = ""
+        Scan("4001", Sub(f)
+                         Dim keyboard = CType(f, frmNumericKeyBoard)
+                         Scan("4001")
+                         shown = keyboard.txtData.Text
+                         keyboard.btnOK.PerformClick()
+                     End Sub)
+        Assert.Equal("2", shown)
+        Assert.Equal(12D, CDec(Db.Exec("inventory", "SELECT qty_available FROM item WHERE item_id = @p0", m_itemId)))
+    End Sub
+
+    <Fact>
     Public Sub EmployeeWithOverdueItemExtendsTime()
         SeedCheckOut(m_assetId, m_employeeId, 0, Date.Now.AddHours(-13))
         CheckOutMode()

@@ -14,6 +14,8 @@ Public Class OPOSScanner
     Private m_strFile As String
     Private m_lngRead As Long
     Private ReadOnly m_queue As New Queue(Of String)
+    Private m_context As Threading.SynchronizationContext
+    Private m_blnPosted As Boolean
 
     Public Property DeviceEnabled As Boolean
     Public Property DataEventEnabled As Boolean
@@ -29,6 +31,7 @@ Public Class OPOSScanner
         m_strFile = IO.Path.Combine(strFolder, DeviceName & ".txt")
         If Not IO.File.Exists(m_strFile) Then IO.File.WriteAllText(m_strFile, "")
         m_lngRead = New IO.FileInfo(m_strFile).Length
+        m_context = If(Threading.SynchronizationContext.Current, New System.Windows.Forms.WindowsFormsSynchronizationContext())
         m_timer = New System.Windows.Forms.Timer With {.Interval = 100}
         m_timer.Start()
         Return 0
@@ -64,11 +67,20 @@ Public Class OPOSScanner
                 If AutoDisable Then DeviceEnabled = False
             End If
         Next
-        If DataEventEnabled AndAlso m_queue.Count > 0 Then
-            _ScanDataLabel = m_queue.Dequeue()
-            DataEventEnabled = False
-            RaiseEvent DataEvent(0)
+        ' The event is posted to the UI thread's queue rather than raised here, so that reads still
+        ' arrive while a handler shows a modal dialog.
+        If DataEventEnabled AndAlso m_queue.Count > 0 AndAlso Not m_blnPosted Then
+            m_blnPosted = True
+            m_context.Post(AddressOf RaiseDataEvent, Nothing)
         End If
+    End Sub
+
+    Private Sub RaiseDataEvent(ByVal state As Object)
+        m_blnPosted = False
+        If Not DataEventEnabled OrElse m_queue.Count = 0 Then Return
+        _ScanDataLabel = m_queue.Dequeue()
+        DataEventEnabled = False
+        RaiseEvent DataEvent(0)
     End Sub
 
     Private Function ReadNewLines() As String()
