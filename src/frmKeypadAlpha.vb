@@ -67,12 +67,23 @@ Public Class frmKeypadAlpha
                 Next
             Case "Space"
                 txtValue.Text &= " "
-            Case "Back"
-                If txtValue.Text.Length > 0 Then txtValue.Text = txtValue.Text.Substring(0, txtValue.Text.Length - 1)
-            Case "Clear"
-                txtValue.Text = ""
             Case Else
-                txtValue.Text &= CType(sender, Button).Text
+                ApplyKey(txtValue, CType(sender, Button).Text)
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' A key of an on-screen keypad: Back drops the last character, Clear empties the box, any
+    ''' other key is typed.
+    ''' </summary>
+    Friend Shared Sub ApplyKey(ByVal txt As TextBox, ByVal strKey As String)
+        Select Case strKey
+            Case "Back"
+                If txt.Text.Length > 0 Then txt.Text = txt.Text.Substring(0, txt.Text.Length - 1)
+            Case "Clear"
+                txt.Text = ""
+            Case Else
+                txt.Text &= strKey
         End Select
     End Sub
 

@@ -37,14 +37,7 @@ Public Class frmNumericKeyBoard
     End Sub
 
     Private Sub Key_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Select Case CType(sender, Button).Text
-            Case "Back"
-                If txtData.Text.Length > 0 Then txtData.Text = txtData.Text.Substring(0, txtData.Text.Length - 1)
-            Case "Clear"
-                txtData.Text = ""
-            Case Else
-                txtData.Text &= CType(sender, Button).Text
-        End Select
+        frmKeypadAlpha.ApplyKey(txtData, CType(sender, Button).Text)
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
