@@ -12,7 +12,8 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
 fi
 dotnet build TelnoRia.slnx -nologo -v q
-# The SQL Server stand-in on a fresh data folder, at the port of tests/App.config.
+# The SQL Server stand-in on a fresh data folder, at the port of tests/App.config; its login
+# (sa, telnoria) is the stand-in's default.
 data=$(mktemp -d)
 dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll --port 14330 --data "$data" --schema src/Database >"$data/server.log" 2>&1 &
 server=$!

@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Builds TelnoRia and the SQL Server stand-in, starts the stand-in with the sample data (port
-# SQL_PORT, 1433 by default, data in .data/) unless something already listens there, then starts
-# the program under the current DISPLAY.
+# SQL_PORT, 1433 by default, data in .data/, login sa with password telnoria as in src/App.config)
+# unless something already listens there, then starts the program under the current DISPLAY.
 set -euo pipefail
 cd "$(dirname "$0")"
 port=${SQL_PORT:-1433}

@@ -49,10 +49,8 @@ Public Class ConfigurationTests
         Using frm = New frmConfiguration().Opened()
             Assert.Equal({"Connected successfully!"}, Ui.Run(Sub() frm.btnTestConnAsset.PerformClick()))
             Assert.Equal({"Connected successfully!"}, Ui.Run(Sub() frm.btnTestConnInventory.PerformClick()))
-            frm.txtHostAsset.Text = "127.0.0.1,1"
-            Dim message = Assert.Single(Ui.Run(Sub() frm.btnTestConnAsset.PerformClick()))
-            Assert.NotEqual("Connected successfully!", message)
-            Assert.NotEmpty(message)
+            frm.txtPassAsset.Text = "wrong"
+            Assert.StartsWith("Login failed for user 'sa'.", Assert.Single(Ui.Run(Sub() frm.btnTestConnAsset.PerformClick())))
         End Using
     End Sub
 

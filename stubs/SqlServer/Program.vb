@@ -3,9 +3,10 @@
 ' without encryption, login, SQL batches, RPC sp_executesql, browse mode for SqlCommandBuilder and
 ' bulk load for SqlBulkCopy) and hands every statement to SQLite, one file per database name in the
 ' data folder. A database that does not exist yet is created by running <schema>/<name>.sql, then
-' <sample>/<name>.sql when a sample folder is given.
+' <sample>/<name>.sql when a sample folder is given; one with neither file nor script is refused at
+' login, as is any user or password but the stand-in's one login.
 '
-' Usage: SqlServer [--port 1433] [--data DIR] [--schema DIR] [--sample DIR]
+' Usage: SqlServer [--port 1433] [--data DIR] [--schema DIR] [--sample DIR] [--user sa] [--password telnoria]
 
 Imports System.Data
 Imports System.Globalization
@@ -23,6 +24,8 @@ Module Program
     Friend DataFolder As String = "data"
     Friend SchemaFolder As String
     Friend SampleFolder As String
+    Friend LoginUser As String = "sa"
+    Friend LoginPassword As String = "telnoria"
     ''' <summary>One statement at a time over all sessions, as SQLite takes one writer.</summary>
     Friend ReadOnly DbLock As New Object
 
@@ -34,6 +37,8 @@ Module Program
                 Case "--data" : DataFolder = args(i + 1)
                 Case "--schema" : SchemaFolder = args(i + 1)
                 Case "--sample" : SampleFolder = args(i + 1)
+                Case "--user" : LoginUser = args(i + 1)
+                Case "--password" : LoginPassword = args(i + 1)
             End Select
         Next
         Directory.CreateDirectory(DataFolder)
@@ -49,12 +54,14 @@ Module Program
     End Sub
 
     ''' <summary>
-    ''' Opens the SQLite file of a database, creating it from its schema and sample scripts.
+    ''' Opens the SQLite file of a database, creating it from its schema and sample scripts;
+    ''' Nothing when the database has neither a file nor a schema script.
     ''' </summary>
     Friend Function OpenDatabase(ByVal strName As String) As SqliteConnection
         Dim strFile As String = Path.Combine(DataFolder, strName.ToLowerInvariant() & ".db")
         SyncLock DbLock
             Dim blnNew As Boolean = Not File.Exists(strFile)
+            If blnNew AndAlso (SchemaFolder Is Nothing OrElse Not File.Exists(Path.Combine(SchemaFolder, strName.ToLowerInvariant() & ".sql"))) Then Return Nothing
             Dim cn As New SqliteConnection("Data Source=" & strFile)
             cn.Open()
             If blnNew Then
@@ -137,7 +144,7 @@ Friend Class Session
                 If msg Is Nothing Then Exit Do
                 Select Case bytType
                     Case &H12 : Prelogin()
-                    Case &H10 : Login(msg)
+                    Case &H10 : If Not Login(msg) Then Exit Do
                     Case &H1 : Batch(msg)
                     Case &H3 : Rpc(msg)
                     Case &H7 : BulkLoad(msg)
@@ -229,12 +236,12 @@ Friend Class Session
         W(BitConverter.GetBytes(lngCount))
     End Sub
 
-    Private Sub WriteError(ByVal strMessage As String)
+    Private Sub WriteError(ByVal strMessage As String, Optional ByVal intNumber As Integer = 50000, Optional ByVal bytClass As Byte = 16)
         Dim strServer As String = "TelnoRiaSqlStandIn"
         W(&HAA)
         WU16(4 + 1 + 1 + 2 + strMessage.Length * 2 + 1 + strServer.Length * 2 + 1 + 4)
-        WI32(50000)
-        W(1, 16)
+        WI32(intNumber)
+        W(1, bytClass)
         WUsVarchar(strMessage)
         WBVarchar(strServer)
         WBVarchar("")
@@ -260,12 +267,31 @@ Friend Class Session
         Send()
     End Sub
 
-    Private Sub Login(ByVal msg As Byte())
-        Dim intOffset As Integer = BitConverter.ToUInt16(msg, 68)
-        Dim intChars As Integer = BitConverter.ToUInt16(msg, 70)
-        Dim strDatabase As String = Encoding.Unicode.GetString(msg, intOffset, intChars * 2)
+    ''' <summary>
+    ''' Takes LOGIN7, whose user name, password and database stand at the offsets and lengths in
+    ''' characters at bytes 40, 44 and 68. A refused login gets its error, and the connection closes.
+    ''' </summary>
+    Private Function Login(ByVal msg As Byte()) As Boolean
+        Dim strUser As String = LoginField(msg, 40)
+        Dim strDatabase As String = LoginField(msg, 68)
         If strDatabase.Length = 0 Then strDatabase = "master"
-        m_db = OpenDatabase(strDatabase)
+        ' The client scrambles each byte of the password: nibbles swapped, then XOR 0xA5.
+        Dim bytPassword As Byte() = Encoding.Unicode.GetBytes(LoginField(msg, 44))
+        For i As Integer = 0 To bytPassword.Length - 1
+            Dim b As Integer = bytPassword(i) Xor &HA5
+            bytPassword(i) = CByte(((b << 4) Or (b >> 4)) And 255)
+        Next
+        If String.Equals(strUser, LoginUser, StringComparison.OrdinalIgnoreCase) AndAlso Encoding.Unicode.GetString(bytPassword) = LoginPassword Then
+            m_db = OpenDatabase(strDatabase)
+            If m_db Is Nothing Then WriteError("Cannot open database """ & strDatabase & """ requested by the login. The login failed.", 4060, 11)
+        End If
+        If m_db Is Nothing Then
+            ' SQL Server follows 4060 with 18456 too, which tells the client not to retry.
+            WriteError("Login failed for user '" & strUser & "'.", 18456, 14)
+            WriteDone(&HFD, 2, 0, 0)
+            Send()
+            Return False
+        End If
         WriteEnvChange(1, strDatabase, "master")
         WriteEnvChange(4, PacketSize.ToString(), PacketSize.ToString())
         W(&HE3)
@@ -281,7 +307,12 @@ Friend Class Session
         W(11, 0, 0, 0)
         WriteDone(&HFD, 0, 0, 0)
         Send()
-    End Sub
+        Return True
+    End Function
+
+    Private Shared Function LoginField(ByVal msg As Byte(), ByVal intAt As Integer) As String
+        Return Encoding.Unicode.GetString(msg, BitConverter.ToUInt16(msg, intAt), BitConverter.ToUInt16(msg, intAt + 2) * 2)
+    End Function
 
 #End Region
 
