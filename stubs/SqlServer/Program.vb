@@ -286,7 +286,7 @@ Friend Class Session
             If m_db Is Nothing Then WriteError("Cannot open database """ & strDatabase & """ requested by the login. The login failed.", 4060, 11)
         End If
         If m_db Is Nothing Then
-            ' SQL Server follows 4060 with 18456 too, which tells the client not to retry.
+            ' As SQL Server does, a refused database (4060) is followed by 18456 too.
             WriteError("Login failed for user '" & strUser & "'.", 18456, 14)
             WriteDone(&HFD, 2, 0, 0)
             Send()
