@@ -28,8 +28,8 @@ Public Class frmAssetReport
 
     ''' <summary>
     ''' Builds one row for each asset whose latest 350/300 transaction is a 350, labelled with the
-    ''' employee or customer on that transaction. Any exception is swallowed and the rows built so
-    ''' far are returned.
+    ''' employee or customer on that transaction. Any exception is shown, and the rows built so far
+    ''' are returned.
     ''' </summary>
     Private Function GetCheckedOutItem() As dsAssetOutstandingItem
         Dim dtmStart As DateTime = Now
@@ -66,8 +66,8 @@ Public Class frmAssetReport
 
                 For Each row In dtAssets.Rows
                     ProgressBar1.PerformStep()
-                    ' This keeps the progress bar painting and also dispatches queued input, so
-                    ' other handlers can run before the loop ends.
+                    ' This keeps the progress bar painting; GenerateReport disables the form, so no
+                    ' queued click starts another report before the loop ends.
                     Application.DoEvents()
 
                     currentAssetID = row("asset_id")
@@ -95,7 +95,12 @@ Public Class frmAssetReport
                             Else
                                 rowEmpID = item("employee_id") & ""
                             End If
-                            rowAcquireDate = item("date_acquired") & ""
+                            ' A missing date_acquired falls back to entry_date.
+                            If item("date_acquired") Is DBNull.Value Then
+                                rowAcquireDate = inOutDate
+                            Else
+                                rowAcquireDate = item("date_acquired")
+                            End If
                             employeeString = ""
 
                             Dim dtDate As Date = item("trans_date")
@@ -121,8 +126,8 @@ Public Class frmAssetReport
                             drNewAsset("EmployeeName") = employeeString
                             drNewAsset("AssetTag") = assetTag
                             drNewAsset("AssetDescription") = currentAssetDesc
-                            drNewAsset("CheckedOutDate") = inOutDate.ToString("dd/MM/yyyy hh:mm:ss")
-                            drNewAsset("AcquiredDate") = rowAcquireDate.ToString("dd/MM/yyyy hh:mm:ss")
+                            drNewAsset("CheckedOutDate") = inOutDate.ToString("dd/MM/yyyy HH:mm:ss")
+                            drNewAsset("AcquiredDate") = rowAcquireDate.ToString("dd/MM/yyyy HH:mm:ss")
 
 
                             ds.AssetOutstanding.AddAssetOutstandingRow(drNewAsset)
@@ -134,7 +139,7 @@ Public Class frmAssetReport
             End If
 
         Catch ex As Exception
-
+            ShowMsgBox(ex.Message)
         End Try
 
 
@@ -149,7 +154,7 @@ Public Class frmAssetReport
     ''' <summary>
     ''' Returns True unless the newest transaction of type 350 or 300 for the asset is a 350 and,
     ''' when intCustomerID is not 0, its customer_id or employee_id equals intCustomerID.
-    ''' intTransactionID is set only on a False result; any exception leaves True and 0.
+    ''' intTransactionID is set only on a False result; any exception goes to the caller.
     ''' </summary>
     Private Function IsItemCheckedIn(assetId As Integer, ByRef intTransactionID As Integer, intCustomerID As Integer) As Boolean
         IsItemCheckedIn = True
@@ -203,7 +208,7 @@ Public Class frmAssetReport
                 con.Close()
             End Using
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
@@ -238,6 +243,7 @@ Public Class frmAssetReport
 
 
     Private Sub GenerateReport(strFilter As String)
+        Me.Enabled = False
         Try
             ' A new ReportDocument is loaded and the data is requeried on every View or Search.
             LoadReport()
@@ -277,6 +283,7 @@ Public Class frmAssetReport
         Catch ex As Exception
             ShowMsgBox(ex.Message)
         End Try
+        Me.Enabled = True
     End Sub
 
 End Class

@@ -16,7 +16,8 @@ Public Class frmConfiguration
     End Sub
 
     ''' <summary>
-    ''' Fills the eight fields by splitting each global connection string on ";" and then on "=".
+    ''' Fills the eight fields by splitting each global connection string on ";" and then on "=",
+    ''' but for the passwords, which a connection string builder reads.
     ''' </summary>
     Private Sub frmConfiguration_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strConnection As String = gConnectionStringPelmeviaAsset
@@ -24,7 +25,6 @@ Public Class frmConfiguration
         Dim convtsIntialCatalog() As String
         Dim convtsDataSource() As String
         Dim convtsUserId() As String
-        Dim convtsPassword() As String
 
         Dim pos As Integer
         Dim IntialCatalog As String
@@ -47,20 +47,21 @@ Public Class frmConfiguration
             End If
         Next
 
-        ' Each of the four keys must be present with an "=", otherwise indexing (1) below fails.
+        ' Data Source, Initial Catalog and User ID must each be present with an "=", otherwise
+        ' indexing (1) below fails.
         ' Index (1) is the text between the first and second "=", so "User ID=sa" gives "sa".
         convtsIntialCatalog = Split(DataSource, "=")
         convtsDataSource = Split(IntialCatalog, "=")
         convtsUserId = Split(UserId, "=")
-        convtsPassword = Split(Password, "=")
 
         Me.txtHostAsset.Text = convtsIntialCatalog(1)
         Me.txtDatabaseAsset.Text = convtsDataSource(1)
         Me.txtLoginAsset.Text = convtsUserId(1)
-        Me.txtPassAsset.Text = convtsPassword(1)
+        ' The password is read whole, with any "=" or quoted ";" in it.
+        Me.txtPassAsset.Text = New SqlConnectionStringBuilder(strConnection).Password
 
-        ' The four key variables are not reset here, so a key missing from the inventory string
-        ' keeps the value found in the asset string.
+        ' The key variables are not reset here, so a host, database or login missing from the
+        ' inventory string keeps the value found in the asset string.
         strConnection = gConnectionStringPelmeviaInventory
         convts = Split(strConnection, ";")
         'Search Intial Catalog
@@ -79,12 +80,11 @@ Public Class frmConfiguration
         convtsIntialCatalog = Split(DataSource, "=")
         convtsDataSource = Split(IntialCatalog, "=")
         convtsUserId = Split(UserId, "=")
-        convtsPassword = Split(Password, "=")
 
         Me.txtHostInventory.Text = convtsIntialCatalog(1)
         Me.txtDatabaseInventory.Text = convtsDataSource(1)
         Me.txtLoginInventory.Text = convtsUserId(1)
-        Me.txtPassInventory.Text = convtsPassword(1)
+        Me.txtPassInventory.Text = New SqlConnectionStringBuilder(strConnection).Password
 
     End Sub
 
@@ -110,8 +110,9 @@ Public Class frmConfiguration
         strLgnInventory = Me.txtLoginInventory.Text.Trim
         strPassInventory = Me.txtPassInventory.Text.Trim
 
-        strResultAsset = "Data Source=" & strSrAsset & ";Initial Catalog=" & strDbAsset & ";Persist Security Info=True;User ID=" & strLgnAsset & ";Password=" & strPassAsset
-        strResultInventory = "Data Source=" & strSrInventory & ";Initial Catalog=" & strDbInventory & ";Persist Security Info=True;User ID=" & strLgnInventory & ";Password=" & strPassInventory
+        ' The builder quotes a value with ";" or "=" in it, so it stays one value.
+        strResultAsset = New SqlConnectionStringBuilder With {.DataSource = strSrAsset, .InitialCatalog = strDbAsset, .PersistSecurityInfo = True, .UserID = strLgnAsset, .Password = strPassAsset}.ConnectionString
+        strResultInventory = New SqlConnectionStringBuilder With {.DataSource = strSrInventory, .InitialCatalog = strDbInventory, .PersistSecurityInfo = True, .UserID = strLgnInventory, .Password = strPassInventory}.ConnectionString
 
         Try
             Dim appSettings As AppSettingsSection
@@ -204,7 +205,7 @@ Public Class frmConfiguration
 
         ' This is the same format btnSave_Click writes, so a successful test matches what would be
         ' saved.
-        strConn = "Data Source=" & strSr & ";Initial Catalog=" & strDb & ";Persist Security Info=True;User ID=" & strLgn & ";Password=" & strPass
+        strConn = New SqlConnectionStringBuilder With {.DataSource = strSr, .InitialCatalog = strDb, .PersistSecurityInfo = True, .UserID = strLgn, .Password = strPass}.ConnectionString
 
         SqlConn = New SqlConnection(strConn)
 
@@ -233,7 +234,7 @@ Public Class frmConfiguration
         strLgn = Me.txtLoginInventory.Text.Trim
         strPass = Me.txtPassInventory.Text.Trim
 
-        strConn = "Data Source=" & strSr & ";Initial Catalog=" & strDb & ";Persist Security Info=True;User ID=" & strLgn & ";Password=" & strPass
+        strConn = New SqlConnectionStringBuilder With {.DataSource = strSr, .InitialCatalog = strDb, .PersistSecurityInfo = True, .UserID = strLgn, .Password = strPass}.ConnectionString
 
         SqlConn = New SqlConnection(strConn)
 

@@ -13,6 +13,7 @@ Public Class frmLogon
                 Dim frm As frmConfiguration
                 frm = New frmConfiguration
                 frm.ShowDialog()
+                frm.Dispose()
                 Exit Sub
             End If
             Dim dt As DataTable

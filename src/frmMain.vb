@@ -113,9 +113,9 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Leaving the form releases both scanners.
+    ''' Leaving or closing the form releases both scanners.
     ''' </summary>
-    Private Sub frmMain_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave
+    Private Sub frmMain_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Leave, Me.FormClosed
         CloseScanner()
     End Sub
 
@@ -379,8 +379,9 @@ Public Class frmMain
             Else
                 ' Only this branch switches back to the asset database. The Customer_Inv,
                 ' Inventory and InvalidBarcode results leave gConnectionString on the inventory
-                ' database.
+                ' database. This customer has no inventory entity, so none from before stays.
                 gConnectionString = gConnectionStringPelmeviaAsset
+                m_inventoryCustomerEntity = Nothing
                 Return BarcodeType.Customer_Ass
 
             End If
@@ -405,6 +406,8 @@ Public Class frmMain
                 dtInventoryCustomer = clsinventorycustomer.GetDataTable(lstParam.ToArray())
                 If dtInventoryCustomer.Rows.Count > 0 Then
                     GetInventoryCustomerEntity(dtInventoryCustomer)
+                    ' This customer has no asset entity, so none from before stays.
+                    m_customerEntity = Nothing
                     txtEmployee.Text = strbarCode
                     lblEmployeeName.Text = "Cust: " & m_inventoryCustomerEntity.Name
                     Return BarcodeType.Customer_Inv
@@ -453,7 +456,8 @@ Public Class frmMain
             Select Case res
                 Case BarcodeType.Asset
                     m_blnItemInventory = False
-                    If txtEmployee.Text.Trim.Length = 0 Then
+                    ' A customer of the inventory database alone has no asset customer entity.
+                    If txtEmployee.Text.Trim.Length = 0 Or (Not m_blnEmployee And m_customerEntity Is Nothing) Then
                         ShowMsgBox("Please scan your employee/customer number")
                         txtEmployee.Focus()
                         Exit Sub
@@ -471,9 +475,9 @@ Public Class frmMain
                     End If
                 Case BarcodeType.Inventory
                     m_blnItemInventory = True
-                    ' Inventory items can be checked out only to a customer. An employee scan
-                    ' leaves m_blnEmployee True and blocks them.
-                    If txtEmployee.Text.Trim.Length = 0 Or m_blnEmployee Then
+                    ' Inventory items can be checked out only to a customer of the inventory
+                    ' database. An employee scan leaves m_blnEmployee True and blocks them.
+                    If txtEmployee.Text.Trim.Length = 0 Or m_blnEmployee Or m_inventoryCustomerEntity Is Nothing Then
                         ShowMsgBox("Please scan your customer number")
                         txtEmployee.Focus()
                         Exit Sub
@@ -1575,7 +1579,8 @@ Public Class frmMain
             For Each iRow In dtTransact.Rows
                 assetID = iRow("asset_id")
                 entryDate = iRow("trans_date")
-                dateAcquired = iRow("date_acquired")
+                ' A missing date_acquired falls back to trans_date.
+                dateAcquired = If(iRow("date_acquired") Is DBNull.Value, entryDate, iRow("date_acquired"))
                 If Not IsItemCheckedIn(assetID, m_employeeEntity.EmployeeId) AndAlso Date.Compare(Date.Now, dateAcquired) = 1 Then
                     transactionId = iRow("transaction_id")
                     params = New SqlClient.SqlParameter(1) {}
@@ -1621,8 +1626,9 @@ Public Class frmMain
             For Each iRow In dtTransact.Rows
                 assetID = iRow("asset_id")
                 entryDate = iRow("entry_date")
-                dateAcquired = iRow("date_acquired")
-                expectedReturnDate = iRow("date_acquired")
+                ' A missing date_acquired falls back to entry_date, as in the View Report list.
+                dateAcquired = If(iRow("date_acquired") Is DBNull.Value, entryDate, iRow("date_acquired"))
+                expectedReturnDate = dateAcquired
                 If Not IsItemCheckedIn(assetID, m_employeeEntity.EmployeeId) AndAlso Date.Compare(Date.Now, expectedReturnDate) = 1 Then
                     Return True
                 End If
@@ -1864,8 +1870,8 @@ Public Class frmMain
         Cursor.Current = Cursors.Default
         Dim endTime As Date = Now
         Dim duration As TimeSpan = endTime - begin
-        ' TimeSpan.Seconds is only the seconds part, so a 65-second load shows 5.
-        lbltime.Text = duration.Seconds & ""
+        ' Whole seconds, so a 65-second load shows 65.
+        lbltime.Text = Int(duration.TotalSeconds) & ""
     End Sub
 
     Private Sub gridDetails_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridDetails.DoubleClick

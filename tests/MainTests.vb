@@ -124,6 +124,9 @@ Public Class MainTests
 
     <Fact>
     Public Sub EmployeeWithOverdueItemExtendsTime()
+        ' One out two days ago with no date acquired, one out and overdue.
+        Db.Exec("asset", "INSERT INTO asset_transactions (trans_type, asset_id, entry_date, trans_date, employee_id, customer_id, record_status) VALUES (350, @p0, @p1, @p1, @p2, 0, 1)",
+                AssetId("3002"), Date.Now.AddDays(-2), m_employeeId)
         SeedCheckOut(m_assetId, m_employeeId, 0, Date.Now.AddHours(-13))
         CheckOutMode()
         Dim extendOffered = False
@@ -134,8 +137,10 @@ Public Class MainTests
         Assert.True(extendOffered)
         Assert.Equal({"You have extended time for outstanding items"}, messages)
         Assert.Equal("Emp: Anna Smith", m_main.lblEmployeeName.Text)
-        Dim acquired = CDate(Transactions(m_assetId).Rows(0)("date_acquired"))
-        Assert.InRange(acquired, Date.Now.AddHours(23.9), Date.Now.AddHours(24.1))
+        For Each id In {m_assetId, AssetId("3002")}
+            Dim acquired = CDate(Transactions(id).Rows(0)("date_acquired"))
+            Assert.InRange(acquired, Date.Now.AddHours(23.9), Date.Now.AddHours(24.1))
+        Next
     End Sub
 
     <Fact>
@@ -177,6 +182,11 @@ Public Class MainTests
         Assert.Empty(Scan("3004"))
         trans = Transactions(AssetId("3004")).Rows(0)
         Assert.Equal({350, m_customerId, 0}, {CInt(trans("trans_type")), CInt(trans("customer_id")), CInt(trans("employee_id"))})
+
+        ' A customer of the inventory database alone takes no asset, nor does the customer before.
+        Assert.Empty(Scan("2100"))
+        Assert.Equal({"Please scan your employee/customer number"}, Scan("3001"))
+        Assert.Equal(1, Transactions(m_assetId).Rows.Count)
     End Sub
 
     <Fact>
@@ -205,6 +215,12 @@ Public Class MainTests
         Dim customerId = CInt(Db.Exec("inventory", "SELECT customer_id FROM customer WHERE customer_number = '2100'"))
         Assert.Equal({gRemove, 2, customerId}, {CInt(trans(0)), CInt(trans(1)), CInt(trans(2))})
         Assert.Equal({"2|4001|Batteries|To customer: Cedar Inc"}, Rows())
+
+        ' A customer of the asset database alone takes no stock, nor does the customer before.
+        Db.Exec("asset", "INSERT INTO customer (customer_number, name, record_status) VALUES ('2002', 'Birch Co', 1)")
+        Scan("2002")
+        Assert.Equal({"Please scan your customer number"}, Scan("4001"))
+        Assert.Equal(1, Db.Table("inventory", "SELECT * FROM inventory_transactions").Rows.Count)
     End Sub
 
     <Fact>

@@ -55,13 +55,27 @@ Public Class ReportTests
     <Fact>
     Public Sub ViewAllListsEachCheckedOutAssetWithItsHolder()
         SeedCheckedOutAssets()
+        ' Out in the afternoon, with no date acquired: the check-out date stands in for it.
+        Dim assetId = CInt(Db.Exec("asset", "INSERT INTO asset (asset_tag, item_id, record_status, is_disposed) VALUES ('T4', (SELECT MIN(item_id) FROM item), 1, 'F'); SELECT @@IDENTITY"))
+        Db.Exec("asset", "INSERT INTO asset_transactions (trans_type, asset_id, entry_date, trans_date, customer_id, employee_id, record_status) VALUES (350, @p0, @p1, @p1, 0, (SELECT MIN(employee_id) FROM employees), 1)",
+                assetId, New Date(2026, 12, 1, 15, 30, 0))
         Using frm = New frmAssetReport().Opened()
             Assert.Empty(Ui.Run(Sub() frm.btnView.PerformClick()))
             Dim lines = ReportLines(frm)
-            Assert.Equal("Total Items: 2", lines(0))
-            Assert.Equal(3, lines.Length)
+            Assert.Equal("Total Items: 3", lines(0))
+            Assert.Equal(4, lines.Length)
+            Assert.Contains(lines, Function(l) l.StartsWith("Employee: Anna Smith - 1001 | T4 | Laptop | 01/12/2026 15:30:00 | 01/12/2026 15:30:00"))
             Assert.Contains(lines, Function(l) l.StartsWith("Employee: Anna Smith - 1001 | T1 | Laptop | 01/12/2026 08:00:00 | 02/12/2026 08:00:00"))
             Assert.Contains(lines, Function(l) l.StartsWith("Customer: Acme Ltd - 2001 | T2 | Laptop"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ViewShowsTheErrorThatStopsTheRows()
+        SeedCheckedOutAssets()
+        Db.Exec("asset", "UPDATE asset_transactions SET entry_date = NULL")
+        Using frm = New frmAssetReport().Opened()
+            Assert.Single(Ui.Run(Sub() frm.btnView.PerformClick()))
         End Using
     End Sub
 
