@@ -26,26 +26,14 @@ Public Class ConfigurationTests
             file = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
             Assert.Equal(AssetString, file.AppSettings.Settings("PelmeviaAssetConnectionString").Value)
             Assert.Equal(expected, file.AppSettings.Settings("PelmeviaInventoryConnectionString").Value)
-        Finally
-            IO.File.WriteAllText(file.FilePath, original)
-            ConfigurationManager.RefreshSection("appSettings")
-            LoadConfiguration()
-        End Try
-    End Sub
 
-    <Fact>
-    Public Sub PasswordsWithSeparatorsLoadAndSaveWhole()
-        gConnectionStringPelmeviaAsset = AssetString.Replace("Password=one", "Password=one=1")
-        gConnectionStringPelmeviaInventory = InventoryString
-        Dim file = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
-        Dim original = IO.File.ReadAllText(file.FilePath)
-        Try
+            ' A password with "=" or ";" in it loads and saves whole.
+            gConnectionStringPelmeviaAsset = AssetString.Replace("Password=one", "Password=one=1")
             Using frm = New frmConfiguration().Opened()
                 Assert.Equal("one=1", frm.txtPassAsset.Text)
                 frm.txtPassAsset.Text = "a;b=c"
                 Assert.Equal({"Saved successfully!"}, Ui.Run(Sub() frm.btnSave.PerformClick()))
             End Using
-            Assert.Equal("a;b=c", New SqlClient.SqlConnectionStringBuilder(gConnectionStringPelmeviaAsset).Password)
             Using frm = New frmConfiguration().Opened()
                 Assert.Equal({"127.0.0.1,14330", "asset", "sa", "a;b=c"}, {frm.txtHostAsset.Text, frm.txtDatabaseAsset.Text, frm.txtLoginAsset.Text, frm.txtPassAsset.Text})
             End Using
