@@ -66,8 +66,8 @@ Public Class frmAssetReport
 
                 For Each row In dtAssets.Rows
                     ProgressBar1.PerformStep()
-                    ' This keeps the progress bar painting; GenerateReport disables the form, so no
-                    ' queued click starts another report before the loop ends.
+                    ' This keeps the progress bar painting. GenerateReport disables the form, so a
+                    ' queued click reaches none of its buttons before the loop ends.
                     Application.DoEvents()
 
                     currentAssetID = row("asset_id")
