@@ -30,7 +30,6 @@ Public Class frmConfiguration
         Dim IntialCatalog As String
         Dim DataSource As String
         Dim UserId As String
-        Dim Password As String
 
         ' Pieces are matched by substring, and the first matching branch wins for each piece.
         convts = Split(strConnection, ";")
@@ -42,8 +41,6 @@ Public Class frmConfiguration
                 IntialCatalog = convts(pos)
             ElseIf InStr(convts(pos), "User ID") > 0 Then
                 UserId = convts(pos)
-            ElseIf InStr(convts(pos), "Password") > 0 Then
-                Password = convts(pos)
             End If
         Next
 
@@ -72,8 +69,6 @@ Public Class frmConfiguration
                 IntialCatalog = convts(pos)
             ElseIf InStr(convts(pos), "User ID") > 0 Then
                 UserId = convts(pos)
-            ElseIf InStr(convts(pos), "Password") > 0 Then
-                Password = convts(pos)
             End If
         Next
 
