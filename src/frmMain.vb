@@ -169,7 +169,7 @@ Public Class frmMain
         Dim dtAsset As DataTable
         Dim dtInventory As DataTable
         Dim intAssetCount As Integer = 0
-        Dim intInventortCount As Integer = 0
+        Dim intInventoryCount As Integer = 0
 
         ' The asset lookup runs with the asset connection string and the item lookup with the
         ' inventory one.
@@ -184,18 +184,18 @@ Public Class frmMain
         gConnectionString = gConnectionStringPelmeviaInventory
         Dim paramItemNumber As New SqlClient.SqlParameter("@item_number", strBarCode)
         dtInventory = clsinventoryitem.GetDataTable(paramItemNumber)
-        intInventortCount = dtInventory.Rows.Count
+        intInventoryCount = dtInventory.Rows.Count
 
         ' GetInventoryItemEntity keeps the previous entity when no item row comes back.
         GetInventoryItemEntity(dtInventory)
 
         ' A barcode must match exactly one of two things: an undisposed asset tag or an inventory
         ' item number. Matching both, or neither, throws.
-        If (intAssetCount > 0 And intInventortCount = 0) Then
+        If (intAssetCount > 0 And intInventoryCount = 0) Then
             m_blnItemInventory = False
-        ElseIf (intAssetCount = 0 And intInventortCount > 0) Then
+        ElseIf (intAssetCount = 0 And intInventoryCount > 0) Then
             m_blnItemInventory = True
-        ElseIf (intAssetCount > 0 And intInventortCount > 0) Then
+        ElseIf (intAssetCount > 0 And intInventoryCount > 0) Then
             Throw New Exception("There is a duplicate barcodes in Asset and Inventory(Item) tables. Please correct it.")
         Else
             ' The scanner is disabled before the throw; DoScannerEvent enables it again
@@ -209,9 +209,9 @@ Public Class frmMain
 
     Private Sub DoCheckIn()
         gIsError = False
-        Dim strEnterdData As String = Me.txtAssetTag.Text.Trim
+        Dim strEnteredData As String = Me.txtAssetTag.Text.Trim
 
-        If strEnterdData.Length = 0 Then
+        If strEnteredData.Length = 0 Then
             ShowMsgBox("Please enter asset tag")
             Exit Sub
         End If
@@ -229,7 +229,7 @@ Public Class frmMain
                 m_HandScanner.AutoDisable = False
                 ' Scanning the same item again while the dialog is open adds one to its count
                 ' instead of importing it. Example: three scans of one item show 3 in the dialog.
-                If gLatestBarcode = strEnterdData Then
+                If gLatestBarcode = strEnteredData Then
                     gLatestQty = gLatestQty + 1
                     gFrmNumericKeyBoard.txtData.Text = gLatestQty
                     Exit Sub
@@ -244,7 +244,7 @@ Public Class frmMain
             Else
                 ' When the previous lookup was an asset, the scan is imported as an asset without
                 ' running DoPreCheckIn for it.
-                gLatestBarcode = strEnterdData
+                gLatestBarcode = strEnteredData
                 PreImportTransaction()
                 gLatestBarcode = ""
                 Exit Sub
@@ -253,11 +253,11 @@ Public Class frmMain
 
         Try
 
-            If DoPreCheckIn(strEnterdData) Then
+            If DoPreCheckIn(strEnteredData) Then
                 Dim qty As Integer
                 If IsInventory() Then
                     gKeyBoardResult = ""
-                    gLatestBarcode = strEnterdData
+                    gLatestBarcode = strEnteredData
                     gLatestQty = 1
                     ' The scanner is re-enabled before the modal dialog, so scans made during it
                     ' re-enter DoCheckIn through the branch above.
@@ -277,7 +277,7 @@ Public Class frmMain
                         End If
                         Try
                             qty = Integer.Parse(gKeyBoardResult)
-                            gLatestBarcode = strEnterdData
+                            gLatestBarcode = strEnteredData
                             Exit Do
                         Catch ex As Exception
                             ShowMsgBox("Incorrect number format")
@@ -296,7 +296,7 @@ Public Class frmMain
                         gFrmNumericKeyBoard.Dispose()
                         gFrmNumericKeyBoard = Nothing
                     End If
-                    gLatestBarcode = strEnterdData
+                    gLatestBarcode = strEnteredData
                     PreImportTransaction()
                     gLatestBarcode = ""
                 End If
@@ -328,7 +328,7 @@ Public Class frmMain
         Dim dtCustomer As DataTable
         Dim dtInventoryCustomer As DataTable
         Dim dtAssetTag As DataTable
-        Dim dtInvetoryAssetTag As DataTable
+        Dim dtInventoryItem As DataTable
 
         Dim lstParam As New List(Of SqlClient.SqlParameter)
 
@@ -416,11 +416,11 @@ Public Class frmMain
                     lstParam.Add(New SqlClient.SqlParameter("@item_number", strbarCode))
                     lstParam.Add(New SqlClient.SqlParameter("@record_status", 1))
 
-                    dtInvetoryAssetTag = clsinventoryitem.GetDataTable(lstParam.ToArray())
+                    dtInventoryItem = clsinventoryitem.GetDataTable(lstParam.ToArray())
 
-                    If dtInvetoryAssetTag.Rows.Count > 0 Then
+                    If dtInventoryItem.Rows.Count > 0 Then
                         txtAssetTag.Text = strbarCode
-                        GetInventoryItemEntity(dtInvetoryAssetTag)
+                        GetInventoryItemEntity(dtInventoryItem)
                         Return BarcodeType.Inventory
                     Else
                         Return BarcodeType.InvalidBarcode
@@ -675,10 +675,9 @@ Public Class frmMain
     Private Sub UpdateCheckInStatus()
         Dim entryDated As Date = Date.Now
         Dim assetTransaction As New AssetTransactionsEntity
-        assetTransaction.TransType = gChecIn
+        assetTransaction.TransType = gCheckIn
         assetTransaction.AssetId = m_assetEntity.AssetId
         assetTransaction.LocationId = m_assetEntity.LocationId
-        assetTransaction.AssetId = m_assetEntity.AssetId
         assetTransaction.OtherLocationId = 0
         assetTransaction.DepartmentId = m_assetEntity.DepartmentId
         assetTransaction.EntryDate = entryDated
@@ -926,12 +925,10 @@ Public Class frmMain
 
     ''' <summary>
     ''' Marks the asset as not checked out, writes a check-in row, then calls
-    ''' ChangeAssetTransactionStatus with 350, in that order.
+    ''' ChangeAssetTransactionStatus with gCheckOut, in that order.
     ''' </summary>
     Private Sub ImportCheckInAssetTransaction()
         Try
-            Dim strAssetTag As String = Me.txtAssetTag.Text.Trim
-
             Dim entryDate As Date = Date.Now
             LoadCheckInItemsOnGrid(entryDate)
 
@@ -943,10 +940,9 @@ Public Class frmMain
                            })
 
             Dim assetTransaction As New AssetTransactionsEntity
-            assetTransaction.TransType = gChecIn
+            assetTransaction.TransType = gCheckIn
             assetTransaction.AssetId = m_assetEntity.AssetId
             assetTransaction.LocationId = m_assetEntity.LocationId
-            assetTransaction.AssetId = m_assetEntity.AssetId
             assetTransaction.OtherLocationId = 0
             assetTransaction.DepartmentId = m_assetEntity.DepartmentId
             assetTransaction.EntryDate = entryDate
@@ -984,7 +980,7 @@ Public Class frmMain
                                          assetTransaction.RecordSource, _
                                          assetTransaction.CompanyId)
 
-            clsasset_transactions.ChangeAssetTransactionStatus(m_assetEntity.AssetId, 350)
+            clsasset_transactions.ChangeAssetTransactionStatus(m_assetEntity.AssetId, gCheckOut)
         Catch ex As Exception
             ShowMsgBox(ex.Message)
         End Try
@@ -996,7 +992,6 @@ Public Class frmMain
     ''' instead of being shown here.
     ''' </summary>
     Private Sub ImportCheckOutAssetTransaction()
-        Dim strAssetTag As String = Me.txtAssetTag.Text.Trim
         Dim entryDate As Date = Date.Now
         LoadCheckOutItemsOnGrid(entryDate)
 
@@ -1037,9 +1032,9 @@ Public Class frmMain
                 Dim customerId As Integer? = 0
                 Dim employeeId As Integer? = 0
                 If m_blnEmployee Then
-                    employeeId = CType(m_employeeEntity.EmployeeId, Integer?)
+                    employeeId = m_employeeEntity.EmployeeId
                 Else
-                    customerId = CType(m_customerEntity.CustomerId, Integer?)
+                    customerId = m_customerEntity.CustomerId
 
                 End If
                 clsasset_transactions.Insert(assetTransaction.TransType, _
@@ -1119,12 +1114,12 @@ Public Class frmMain
 
         If dt.Rows.Count > 0 Then
 
-            Dim invetorInventoryEntity As New InventoryInventoryEntity
-            invetorInventoryEntity.ItemId = m_inventoryItemEntity.ItemId
-            invetorInventoryEntity.InventoryId = dt.Rows(0).Item("inventory_id")
-            invetorInventoryEntity.Quantity = dt.Rows(0).Item("quantity")
-            invetorInventoryEntity.LocationId = dt.Rows(0).Item("location_id")
-            Return invetorInventoryEntity
+            Dim inventoryInventoryEntity As New InventoryInventoryEntity
+            inventoryInventoryEntity.ItemId = m_inventoryItemEntity.ItemId
+            inventoryInventoryEntity.InventoryId = dt.Rows(0).Item("inventory_id")
+            inventoryInventoryEntity.Quantity = dt.Rows(0).Item("quantity")
+            inventoryInventoryEntity.LocationId = dt.Rows(0).Item("location_id")
+            Return inventoryInventoryEntity
         End If
         Return Nothing
     End Function
@@ -1322,7 +1317,7 @@ Public Class frmMain
     ''' Typed entries must parse as an integer, so only numeric barcodes can be entered this way.
     ''' The trimmed text then takes the same path as a scan.
     ''' </summary>
-    Private Sub btnKeyborard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKeyboard.Click
+    Private Sub btnKeyboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKeyboard.Click
         gConnectionString = gConnectionStringPelmeviaAsset
         gKeyBoardResult = ""
 
@@ -1335,7 +1330,7 @@ Public Class frmMain
 
         Else
             Try
-                Dim intData = Integer.Parse(gKeyBoardResult.Trim)
+                Integer.Parse(gKeyBoardResult.Trim)
 
             Catch ex As Exception
                 ShowMsgBox("Incorrect number format")
@@ -1397,13 +1392,11 @@ Public Class frmMain
     ''' </summary>
     Private Sub EnableScanner()
         If m_USBScanner.Claimed = False Then
-            Dim USBScannner = "USBScanner"
-            m_USBScanner.Open(USBScannner)
+            m_USBScanner.Open("USBScanner")
             m_USBScanner.ClaimDevice(1000)
         End If
         If m_HandScanner.Claimed = False Then
-            Dim HandScanner = "HandScanner"
-            m_HandScanner.Open(HandScanner)
+            m_HandScanner.Open("HandScanner")
             m_HandScanner.ClaimDevice(1000)
         End If
 
@@ -1481,7 +1474,7 @@ Public Class frmMain
         Dim assetID As Integer
         Dim dtItemsOut As DataTable
         Dim dtTransact As DataTable
-        Dim diff2 As Integer
+        Dim minutesPastAcquired As Integer
         Dim intPersonId As Integer
         If m_blnEmployee Then
             m_strEmployeeName = "To employee: " & m_employeeEntity.FirstName & " " & m_employeeEntity.LastName
@@ -1528,8 +1521,8 @@ Public Class frmMain
                     gridDetails.Rows.Insert(0, arrGridData)
                     ' Overdue means at least 720 minutes, or 12 hours, past date_acquired.
                     ' Example: date_acquired 08:00 turns the row pink from 20:00 the same day.
-                    diff2 = CType(DateDiff(DateInterval.Minute, CType(strAcquiredDate, Date), DateTime.Now), Integer)
-                    If diff2 >= 720 Then
+                    minutesPastAcquired = CType(DateDiff(DateInterval.Minute, CType(strAcquiredDate, Date), DateTime.Now), Integer)
+                    If minutesPastAcquired >= 720 Then
                         gridDetails.Rows(0).DefaultCellStyle.BackColor = Color.Pink
                         isHasOverDue = True
                     End If
@@ -1612,7 +1605,6 @@ Public Class frmMain
         Dim assetID As Integer
         Dim entryDate As Date
         Dim dateAcquired As Date
-        Dim expectedReturnDate As Date
         If m_blnEmployee Then
             iCount = 1
             params = New SqlClient.SqlParameter(2) {}
@@ -1628,8 +1620,7 @@ Public Class frmMain
                 entryDate = iRow("entry_date")
                 ' A missing date_acquired falls back to entry_date, as in the View Report list.
                 dateAcquired = If(iRow("date_acquired") Is DBNull.Value, entryDate, iRow("date_acquired"))
-                expectedReturnDate = dateAcquired
-                If Not IsItemCheckedIn(assetID, m_employeeEntity.EmployeeId) AndAlso Date.Compare(Date.Now, expectedReturnDate) = 1 Then
+                If Not IsItemCheckedIn(assetID, m_employeeEntity.EmployeeId) AndAlso Date.Compare(Date.Now, dateAcquired) = 1 Then
                     Return True
                 End If
 
@@ -1677,7 +1668,7 @@ Public Class frmMain
                 While reader.Read()
                     ' Only a type 350 row whose customer_id or employee_id equals the given id
                     ' gives False. Any other newest row, or no row at all, leaves True.
-                    If reader("trans_type") = 350 Then
+                    If reader("trans_type") = gCheckOut Then
                         If reader("customer_id") Is DBNull.Value = False Then
                             If reader("customer_id") = intCustomerId Then
                                 bIsCheckedIn = False

@@ -12,7 +12,7 @@ Module mdlVariables
     End Enum
 
     ' Asset transaction types.
-    Public Const gChecIn As Integer = 300
+    Public Const gCheckIn As Integer = 300
     Public Const gCheckOut As Integer = 350
     ' Inventory transaction types.
     Public Const gAdd As Integer = 1

@@ -66,9 +66,9 @@ Public Class DataTests
         Dim day = New Date(2026, 12, 1, 8, 0, 0)
         Dim first = CheckOut(1, 0, 5, day)
         Dim other = CheckOut(2, 0, 5, day)
-        Dim checkIn = clsasset_transactions.Insert(gChecIn, 1, 1, Nothing, 1, 1, Nothing, Nothing, day, day, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, "SN", 1, "KIOSK", 1)
+        Dim checkIn = clsasset_transactions.Insert(gCheckIn, 1, 1, Nothing, 1, 1, Nothing, Nothing, day, day, Nothing, Nothing, Nothing, 0, Nothing, Nothing, Nothing, Nothing, "SN", 1, "KIOSK", 1)
         Dim row = clsasset_transactions.GetDataTable(New SqlParameter("@transaction_id", checkIn)).Rows(0)
-        Assert.Equal({gChecIn, 1}, {row("trans_type"), row("asset_id")})
+        Assert.Equal({gCheckIn, 1}, {row("trans_type"), row("asset_id")})
         Assert.Equal(DBNull.Value, row("date_acquired"))
         Assert.Equal(DBNull.Value, row("customer_id"))
 
