@@ -15,7 +15,7 @@ Public Class frmAssetReport
 
     End Sub
 
-    Private Sub frmReportViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAssetReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This hides the viewer's side tool panel.
         crvReport.ToolPanelView = CrystalDecisions.Windows.Forms.ToolPanelViewType.None
     End Sub
@@ -163,14 +163,14 @@ Public Class frmAssetReport
         Try
             ' AND binds tighter than OR, so this reads as (350 and asset) or (300 and asset), and
             ' TOP (1) with the DESC order keeps only the latest such row.
-            Dim mQuery = "SELECT TOP (1) transaction_id, trans_type, asset_id, trans_date, customer_id, employee_id " &
+            Dim strQuery = "SELECT TOP (1) transaction_id, trans_type, asset_id, trans_date, customer_id, employee_id " &
                           "FROM asset_transactions " &
                           "WHERE(trans_type = 350) And (asset_id = @asset_id) " &
                               "Or (trans_type = 300) And (asset_id = @asset_id) " &
                           "ORDER BY trans_date DESC"
 
             Using con As New SqlClient.SqlConnection(gConnectionString)
-                Dim cmd As New SqlClient.SqlCommand(mQuery, con)
+                Dim cmd As New SqlClient.SqlCommand(strQuery, con)
 
                 con.Open()
 
@@ -181,7 +181,7 @@ Public Class frmAssetReport
                 Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
 
                 While dr.Read()
-                    If dr("trans_type") = 350 Then
+                    If dr("trans_type") = gCheckOut Then
                         If intCustomerID = 0 Then
                             intTransactionID = dr("transaction_id")
                             IsItemCheckedIn = False
@@ -277,8 +277,7 @@ Public Class frmAssetReport
 
                 crvReport.ReportSource = m_rdReport
                 crvReport.Refresh()
-                ' In VB, 120% is an Integer literal with a type character, so this passes 120.
-                crvReport.Zoom(120%)
+                crvReport.Zoom(120)
             End If
         Catch ex As Exception
             ShowMsgBox(ex.Message)
