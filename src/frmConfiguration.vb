@@ -11,7 +11,7 @@ Public Class frmConfiguration
     ''' <summary>
     ''' Closing discards any edits that were not saved.
     ''' </summary>
-    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExit.Click
+    Private Sub btnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExit.Click
         Me.Close()
     End Sub
 
@@ -21,64 +21,62 @@ Public Class frmConfiguration
     ''' </summary>
     Private Sub frmConfiguration_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strConnection As String = gConnectionStringPelmeviaAsset
-        Dim convts() As String
-        Dim convtsIntialCatalog() As String
-        Dim convtsDataSource() As String
-        Dim convtsUserId() As String
+        Dim strParts() As String
+        Dim strDataSourceParts() As String
+        Dim strInitialCatalogParts() As String
+        Dim strUserIdParts() As String
 
         Dim pos As Integer
-        Dim IntialCatalog As String
+        Dim InitialCatalog As String
         Dim DataSource As String
         Dim UserId As String
 
         ' Pieces are matched by substring, and the first matching branch wins for each piece.
-        convts = Split(strConnection, ";")
-        'Search Intial Catalog
-        For pos = 0 To convts.Length - 1
-            If InStr(convts(pos), "Data Source") > 0 Then
-                DataSource = convts(pos)
-            ElseIf InStr(convts(pos), "Initial Catalog") > 0 Then
-                IntialCatalog = convts(pos)
-            ElseIf InStr(convts(pos), "User ID") > 0 Then
-                UserId = convts(pos)
+        strParts = Split(strConnection, ";")
+        For pos = 0 To strParts.Length - 1
+            If InStr(strParts(pos), "Data Source") > 0 Then
+                DataSource = strParts(pos)
+            ElseIf InStr(strParts(pos), "Initial Catalog") > 0 Then
+                InitialCatalog = strParts(pos)
+            ElseIf InStr(strParts(pos), "User ID") > 0 Then
+                UserId = strParts(pos)
             End If
         Next
 
         ' Data Source, Initial Catalog and User ID must each be present with an "=", otherwise
         ' indexing (1) below fails.
         ' Index (1) is the text between the first and second "=", so "User ID=sa" gives "sa".
-        convtsIntialCatalog = Split(DataSource, "=")
-        convtsDataSource = Split(IntialCatalog, "=")
-        convtsUserId = Split(UserId, "=")
+        strDataSourceParts = Split(DataSource, "=")
+        strInitialCatalogParts = Split(InitialCatalog, "=")
+        strUserIdParts = Split(UserId, "=")
 
-        Me.txtHostAsset.Text = convtsIntialCatalog(1)
-        Me.txtDatabaseAsset.Text = convtsDataSource(1)
-        Me.txtLoginAsset.Text = convtsUserId(1)
+        Me.txtHostAsset.Text = strDataSourceParts(1)
+        Me.txtDatabaseAsset.Text = strInitialCatalogParts(1)
+        Me.txtLoginAsset.Text = strUserIdParts(1)
         ' The password is read whole, with any "=" or quoted ";" in it.
         Me.txtPassAsset.Text = New SqlConnectionStringBuilder(strConnection).Password
 
         ' The key variables are not reset here, so a host, database or login missing from the
         ' inventory string keeps the value found in the asset string.
         strConnection = gConnectionStringPelmeviaInventory
-        convts = Split(strConnection, ";")
-        'Search Intial Catalog
-        For pos = 0 To convts.Length - 1
-            If InStr(convts(pos), "Data Source") > 0 Then
-                DataSource = convts(pos)
-            ElseIf InStr(convts(pos), "Initial Catalog") > 0 Then
-                IntialCatalog = convts(pos)
-            ElseIf InStr(convts(pos), "User ID") > 0 Then
-                UserId = convts(pos)
+        strParts = Split(strConnection, ";")
+        For pos = 0 To strParts.Length - 1
+            If InStr(strParts(pos), "Data Source") > 0 Then
+                DataSource = strParts(pos)
+            ElseIf InStr(strParts(pos), "Initial Catalog") > 0 Then
+                InitialCatalog = strParts(pos)
+            ElseIf InStr(strParts(pos), "User ID") > 0 Then
+                UserId = strParts(pos)
             End If
         Next
 
-        convtsIntialCatalog = Split(DataSource, "=")
-        convtsDataSource = Split(IntialCatalog, "=")
-        convtsUserId = Split(UserId, "=")
+        strDataSourceParts = Split(DataSource, "=")
+        strInitialCatalogParts = Split(InitialCatalog, "=")
+        strUserIdParts = Split(UserId, "=")
 
-        Me.txtHostInventory.Text = convtsIntialCatalog(1)
-        Me.txtDatabaseInventory.Text = convtsDataSource(1)
-        Me.txtLoginInventory.Text = convtsUserId(1)
+        Me.txtHostInventory.Text = strDataSourceParts(1)
+        Me.txtDatabaseInventory.Text = strInitialCatalogParts(1)
+        Me.txtLoginInventory.Text = strUserIdParts(1)
         Me.txtPassInventory.Text = New SqlConnectionStringBuilder(strConnection).Password
 
     End Sub

@@ -32,20 +32,20 @@ Public Class frmCustomerReport
             For Each inventoryRow As DataRow In _tableInventoryCustomer.Rows
                 ' Appending "" turns DBNull into an empty string, so customers without a number
                 ' are skipped.
-                Dim _noCustomer As String = inventoryRow("customer_number") & ""
+                Dim _customerNumber As String = inventoryRow("customer_number") & ""
 
-                If _noCustomer = String.Empty Then
+                If _customerNumber = String.Empty Then
                     Continue For
                 End If
                 gConnectionString = gConnectionStringPelmeviaAsset
 
                 ' Quotes are doubled for the filter literal, e.g. O'Brien becomes 'O''Brien'.
-                Dim _selectAssetEmployees As DataRow() = _tableAssetEmployees.Select("employee_number ='" & _noCustomer.Replace("'", "''") & "'")
-                Dim _selectAssetCustomer As DataRow() = _tableAssetCustomer.Select("customer_number ='" & _noCustomer.Replace("'", "''") & "'")
+                Dim _selectAssetEmployees As DataRow() = _tableAssetEmployees.Select("employee_number ='" & _customerNumber.Replace("'", "''") & "'")
+                Dim _selectAssetCustomer As DataRow() = _tableAssetCustomer.Select("customer_number ='" & _customerNumber.Replace("'", "''") & "'")
 
                 If _selectAssetEmployees.Count = 0 And _selectAssetCustomer.Count = 0 Then
                     ' The array order (id, number, name) matches the grid's column order.
-                    Dim row As String() = New String() {inventoryRow("customer_id") & "", _noCustomer, inventoryRow("name") & ""}
+                    Dim row As String() = New String() {inventoryRow("customer_id") & "", _customerNumber, inventoryRow("name") & ""}
 
                     gridCustomer.Rows.Add(row)
                 End If
@@ -74,21 +74,21 @@ Public Class frmCustomerReport
             _tableAssetCustomer = clscustomer.GetDataTable
 
 
-            Using bulkCopy As New SqlClient.SqlConnection(gConnectionStringPelmeviaAsset)
-                bulkCopy.Open()
-                Using sqlBulkCopy As New SqlClient.SqlBulkCopy(bulkCopy)
+            Using connection As New SqlClient.SqlConnection(gConnectionStringPelmeviaAsset)
+                connection.Open()
+                Using sqlBulkCopy As New SqlClient.SqlBulkCopy(connection)
                     sqlBulkCopy.DestinationTableName = "dbo.customer"
                     Try
                         ' The clone has the asset schema, and ImportRow copies only same-named
                         ' columns.
                         Dim _table As DataTable = _tableAssetCustomer.Clone
                         For Each inventoryRow As DataRow In _tableInventoryCustomer.Rows
-                            Dim _noCustomer As String = inventoryRow("customer_number") & ""
+                            Dim _customerNumber As String = inventoryRow("customer_number") & ""
 
-                            If _noCustomer = String.Empty Then
+                            If _customerNumber = String.Empty Then
                                 Continue For
                             End If
-                            Dim _selectAssetCustomer As DataRow() = _tableAssetCustomer.Select("customer_number ='" & _noCustomer.Replace("'", "''") & "'")
+                            Dim _selectAssetCustomer As DataRow() = _tableAssetCustomer.Select("customer_number ='" & _customerNumber.Replace("'", "''") & "'")
 
                             If _selectAssetCustomer.Count = 0 Then
                                 _table.ImportRow(inventoryRow)
@@ -107,24 +107,24 @@ Public Class frmCustomerReport
 
             ' This second copy is independent of the first; if it fails, the rows already written
             ' to the asset database stay.
-            Using bulkCopy As New SqlClient.SqlConnection(gConnectionStringPelmeviaInventory)
-                bulkCopy.Open()
-                Using sqlBulkCopy As New SqlClient.SqlBulkCopy(bulkCopy)
+            Using connection As New SqlClient.SqlConnection(gConnectionStringPelmeviaInventory)
+                connection.Open()
+                Using sqlBulkCopy As New SqlClient.SqlBulkCopy(connection)
                     sqlBulkCopy.DestinationTableName = "dbo.customer"
                     Try
                         Dim _table As DataTable = _tableInventoryCustomer.Clone
                         ' Uses the asset table loaded before the first copy, so rows just inserted
                         ' there are not copied back.
-                        For Each inventoryRow As DataRow In _tableAssetCustomer.Rows
-                            Dim _noCustomer As String = inventoryRow("customer_number") & ""
+                        For Each assetRow As DataRow In _tableAssetCustomer.Rows
+                            Dim _customerNumber As String = assetRow("customer_number") & ""
 
-                            If _noCustomer = String.Empty Then
+                            If _customerNumber = String.Empty Then
                                 Continue For
                             End If
-                            Dim _selectInventoryCustomer As DataRow() = _tableInventoryCustomer.Select("customer_number ='" & _noCustomer.Replace("'", "''") & "'")
+                            Dim _selectInventoryCustomer As DataRow() = _tableInventoryCustomer.Select("customer_number ='" & _customerNumber.Replace("'", "''") & "'")
 
                             If _selectInventoryCustomer.Count = 0 Then
-                                _table.ImportRow(inventoryRow)
+                                _table.ImportRow(assetRow)
                             End If
 
                         Next
