@@ -2,10 +2,6 @@ Imports System.Data.SqlClient
 
 Partial Friend NotInheritable Class clsasset
 
-#Region "Initialisation/Destruction"
-
-#End Region
-
 #Region "Methods"
 
     ''' <summary>
@@ -52,8 +48,8 @@ Partial Friend NotInheritable Class clsasset
                                       ByRef strIsCheckedOut As String) As Integer
         Dim strSQL As String = "SELECT asset_id, is_disposed, is_checked_out, record_status FROM asset " & _
                                 "WHERE (asset_tag = @asset_tag)"
-        Dim strAssetID As Integer
-        Dim strRecordStatus As Integer
+        Dim intAssetID As Integer
+        Dim intRecordStatus As Integer
         Using objConnection As New SqlConnection(gConnectionString)
             Dim objCommand As New SqlCommand(strSQL, objConnection)
             objConnection.Open()
@@ -67,18 +63,18 @@ Partial Friend NotInheritable Class clsasset
             ' last row read wins. With no match the function returns 0 and leaves the ByRef flags
             ' at the caller's values.
             While readAsset.Read
-                strAssetID = CInt(readAsset.Item("asset_id"))
+                intAssetID = CInt(readAsset.Item("asset_id"))
                 ' The flags come back as the text form of the column values. A NULL in either
                 ' column makes CStr throw.
                 strIsDisposed = CStr(readAsset.Item("is_disposed"))
                 strIsCheckedOut = CStr(readAsset.Item("is_checked_out"))
-                strRecordStatus = CInt(readAsset.Item("record_status"))
+                intRecordStatus = CInt(readAsset.Item("record_status"))
             End While
 
             readAsset.Close()
             objConnection.Close()
         End Using
-        Return strAssetID
+        Return intAssetID
     End Function
 
 

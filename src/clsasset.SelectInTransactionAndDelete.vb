@@ -328,7 +328,7 @@ Partial Friend NotInheritable Class clsasset
     ''' </summary>
     Friend Shared Function GetAssetDescriptionByCode(ByVal strCode As String) As String
 
-        Dim strItemName As String = ""
+        Dim strDescription As String = ""
         Try
             ' Only rows with is_disposed = 'F' match, and the inner join drops assets whose
             ' item_id has no row in [item].
@@ -343,9 +343,9 @@ Partial Friend NotInheritable Class clsasset
                 While rdrReader.Read
                     ' Concatenating with "" turns a DBNull description into an empty string. That
                     ' empty string then becomes "No Description" below.
-                    strItemName = rdrReader(0) & ""
-                    If (strItemName = "") Then
-                        strItemName = "No Description"
+                    strDescription = rdrReader(0) & ""
+                    If (strDescription = "") Then
+                        strDescription = "No Description"
                     End If
                     ' Only the first row is read. If the same tag appears on several undisposed
                     ' assets, the one returned is whichever the server yields first.
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class clsasset
             Throw New ApplicationException("clsasset.GetAssetDescriptionByCode: Error retrieving data from table ""asset"": " & excError.Message, excError)
         End Try
 
-        Return strItemName
+        Return strDescription
 
     End Function
 
