@@ -396,9 +396,9 @@ Partial Friend NotInheritable Class clsasset
                                         ' and "po" both address column "po". A name that is not in
                                         ' the SELECT list throws and reaches the caller as an
                                         ' update error.
-                                        dtb.Rows(0).Item(spParam.ParameterName.Trim(CType("@", Char))) = DBNull.Value
+                                        dtb.Rows(0).Item(spParam.ParameterName.Trim("@"c)) = DBNull.Value
                                     Else
-                                        dtb.Rows(0).Item(spParam.ParameterName.Trim(CType("@", Char))) = spParam.Value
+                                        dtb.Rows(0).Item(spParam.ParameterName.Trim("@"c)) = spParam.Value
                                     End If
                                 Next
                                 dad.Update(dtb)

@@ -753,7 +753,7 @@ Public Class frmMain
             inventoryTrans.TransType = gAdd
             inventoryTrans.ItemId = m_inventoryItemEntity.ItemId
             inventoryTrans.LocationId = m_inventoryInventoryEntity.LocationId
-            inventoryTrans.UserId = 1
+            inventoryTrans.UserId = gInventoryUserID
             inventoryTrans.LineItemId = 0
             inventoryTrans.InventoryId = m_inventoryInventoryEntity.InventoryId
             inventoryTrans.ActionType = 0
